@@ -1,0 +1,17 @@
+Imports System.Windows.Forms
+
+Public Class frmRotate
+    Public file_label As Windows.Forms.Label
+
+    Private Sub Form7_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        '+++++++++++++++++++++
+        ' Used to display image rotation
+        '+++++++++++++++++++++
+
+        frmMain.frm7 = Me
+        file_label = Label1
+
+    End Sub
+
+
+End Class
