@@ -49,7 +49,7 @@ Public Class ImageFile
         Dim New_date_as_String As String
         Dim object_enc As System.Text.Encoding
 
-        Filename = strFullFilename.Substring(strFullFilename.LastIndexOf("\") + 1)
+        Filename = strFullFilename.Substring(strFullFilename.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
         Foldername = strFullFilename.Substring(0, strFullFilename.Length - Filename.Length)
 
         Dim Xoffset As Integer
@@ -145,7 +145,7 @@ Public Class ImageFile
 
                     ' Fallback source for the two property items when the photo lacks them. Their
                     ' values are overwritten below, so only the item shells are needed.
-                    Dim fs1 As New System.IO.FileStream(Application.StartupPath & "\dummy_image.jpg", IO.FileMode.OpenOrCreate, IO.FileAccess.Read)
+                    Dim fs1 As New System.IO.FileStream(Application.StartupPath & IO.Path.DirectorySeparatorChar & "dummy_image.jpg", IO.FileMode.OpenOrCreate, IO.FileAccess.Read)
                     Dim strw As Integer = fs1.Length
                     Dim bt(strw) As Byte
                     Dim Img As Image
@@ -237,7 +237,7 @@ Public Class ImageFile
 
                 For i As Integer = 1 To filenamelist.Count
 
-                    File_name = filenamelist.Item(i).Substring(filenamelist.Item(i).LastIndexOf("\") + 1)
+                    File_name = filenamelist.Item(i).Substring(filenamelist.Item(i).LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
                     image_file_list.Add(File_name)
                 Next
 
@@ -250,7 +250,7 @@ Public Class ImageFile
 
                 For i As Integer = 0 To filenamelist.Count - 1
 
-                    File_name = image_file_list.Item(i).Substring(image_file_list.Item(i).LastIndexOf("\") + 1).ToLower
+                    File_name = image_file_list.Item(i).Substring(image_file_list.Item(i).LastIndexOf(IO.Path.DirectorySeparatorChar) + 1).ToLower
 
                     If File_name.Contains("_") Then
                         Dim pos_of_sep As Integer = File_name.IndexOf("_")
@@ -318,9 +318,9 @@ Public Class ImageFile
 save_file:
             ' Example: target 7 and "beach.jpg" give "000007_beach.jpg". The output is always
             ' JPEG, whatever the source extension.
-            LetterBoxImage.Save(strFolderName & "\" & Target_Prefix_number.ToString("000000") & "_" & Filename, ImageFormat.Jpeg)
+            LetterBoxImage.Save(strFolderName & IO.Path.DirectorySeparatorChar & Target_Prefix_number.ToString("000000") & "_" & Filename, ImageFormat.Jpeg)
         Else
-            LetterBoxImage.Save(strFolderName & "\" & Filename, ImageFormat.Jpeg)
+            LetterBoxImage.Save(strFolderName & IO.Path.DirectorySeparatorChar & Filename, ImageFormat.Jpeg)
         End If
 
 

@@ -123,7 +123,7 @@ Public Class frmMagnifier
                         MessageBox.Show("Microsoft Media Player can't preview this!", "Media Player Problem", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     End Try
                 Else
-                    PictureBox1.Image = Image.FromFile(Application.StartupPath & "\mm.jpg")
+                    PictureBox1.Image = Image.FromFile(Application.StartupPath & IO.Path.DirectorySeparatorChar & "mm.jpg")
                     ' This flag stops the external launch, but the placeholder picture still
                     ' shows.
                     If Not frmMain.do_not_preview_mm Then
@@ -169,7 +169,7 @@ Public Class frmMagnifier
                     ' an error from the image loader.
                     stream_in = System.IO.File.OpenRead(filename)
                 Catch e As Exception
-                    Dim test_file As String = filename.Substring(filename.LastIndexOf("\") + 1)
+                    Dim test_file As String = filename.Substring(filename.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
                     MessageBox.Show("The file " & test_file & " is missing")
                     Exit Sub
                 End Try
@@ -197,7 +197,7 @@ Public Class frmMagnifier
 
             ' Any other type shows a question picture and opens in its associated program.
             Case Else
-                PictureBox1.Image = Image.FromFile(Application.StartupPath & "\question.jpg")
+                PictureBox1.Image = Image.FromFile(Application.StartupPath & IO.Path.DirectorySeparatorChar & "question.jpg")
 
                 Try
                     myprocess = System.Diagnostics.Process.Start(filename)
@@ -272,7 +272,7 @@ Public Class frmMagnifier
             myimage = Image.FromStream(stream_in)
             stream_in.Close()
         Catch e2 As Exception
-            Dim test_file As String = caption.Substring(caption.LastIndexOf("\") + 1)
+            Dim test_file As String = caption.Substring(caption.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
             MessageBox.Show("The file " & test_file & " is missing")
             Exit Sub
 

@@ -88,7 +88,7 @@ Partial Public Class frmMain
     'indicate the beginning of a drag by passing the selected items
     'collection to the DoDragDrop function
     Private Sub ListView1_ItemDrag(ByVal sender As Object, _
-            ByVal e As System.Windows.Forms.ItemDragEventArgs)
+            ByVal e As System.Windows.Forms.ItemDragEventArgs) Handles ListView1.ItemDrag
         ListView1.AllowDrop = True
 
         ' if not for external ...perform move operation
@@ -97,7 +97,7 @@ Partial Public Class frmMain
 
     'Determine whether the move is permissible
     Private Sub ListView1_DragOver(ByVal sender As Object, _
-           ByVal e As System.Windows.Forms.DragEventArgs)
+           ByVal e As System.Windows.Forms.DragEventArgs) Handles ListView1.DragOver
         Static Fading As Boolean = False
 
         If e.Data.GetDataPresent(DataFormats.FileDrop) Then
@@ -130,7 +130,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub ListView1_DragEnter(ByVal sender As Object, _
-            ByVal e As System.Windows.Forms.DragEventArgs)
+            ByVal e As System.Windows.Forms.DragEventArgs) Handles ListView1.DragEnter
         Dim I As Int32
         'ListView1-->ListView1
         'make sure the data can be retrieved in this format.
@@ -149,7 +149,7 @@ Partial Public Class frmMain
 
 
     Private Sub ListView1_DragDrop(ByVal sender As Object, _
-            ByVal e As System.Windows.Forms.DragEventArgs)
+            ByVal e As System.Windows.Forms.DragEventArgs) Handles ListView1.DragDrop
 
         Dim screen_pt As New Point(e.X, e.Y)
         Dim client_pt As Point = ListView1.PointToClient(screen_pt)
@@ -227,7 +227,7 @@ Partial Public Class frmMain
                 Else
                     Try
                         If Microsoft.VisualBasic.Left(Possible_File.Substring( _
-                            Possible_File.LastIndexOf("\") + 1).ToLower, 2) = "._" Then is_mac = True Else is_mac = False
+                            Possible_File.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1).ToLower, 2) = "._" Then is_mac = True Else is_mac = False
 
                         If check_supported(Possible_File_type) = False Then 'add the current file to the list if it is an image
                             ' if the file is not an image then display a message box
@@ -240,10 +240,10 @@ Partial Public Class frmMain
                             ' its thumbnail.
                             Select Case Possible_File_type
                                 Case "mp4", "mpg", "divx", "wmv", "avi", "mov", "mpeg", "3gp", "mpa", "asf"
-                                    CreateThumbNail(Application.StartupPath + "\film.jpg")
+                                    CreateThumbNail(Application.StartupPath + IO.Path.DirectorySeparatorChar & "film.jpg")
                                     list_size = list_size + ti.FileSize
                                 Case "mp3", "wav"
-                                    CreateThumbNail(Application.StartupPath + "\music.jpg")
+                                    CreateThumbNail(Application.StartupPath + IO.Path.DirectorySeparatorChar & "music.jpg")
                                     list_size = list_size + ti.FileSize
 
                                 Case "jpg", "jpeg", "bmp", "gif", "tif", "ico", "wmf"
@@ -257,7 +257,7 @@ Partial Public Class frmMain
                                         list_size = list_size + ti.FileSize
                                     End If
                                 Case Else
-                                    CreateThumbNail(Application.StartupPath + "\question.jpg")
+                                    CreateThumbNail(Application.StartupPath + IO.Path.DirectorySeparatorChar & "question.jpg")
                                     list_size = list_size + ti.FileSize
                             End Select
 
@@ -342,7 +342,7 @@ Partial Public Class frmMain
 
     'show the full file name and size of the item under the mouse
     'if there is no item, the tooltip is cleared
-    Private Sub ListView1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub ListView1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListView1.MouseMove
 
         'define a current item that equals the listview1
         'item that is found at the location of X and Y of the mouse
@@ -365,7 +365,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub ListView1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ListView1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListView1.Click
         ti = ListView1.SelectedItems(0).Tag
         If large_on = False Then
             Exit Sub
@@ -375,7 +375,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub Timer1_Elapsed(ByVal sender As System.Object, ByVal e As System.Timers.ElapsedEventArgs)
+    Private Sub Timer1_Elapsed(ByVal sender As System.Object, ByVal e As System.Timers.ElapsedEventArgs) Handles Timer1.Elapsed
 
         ' With an empty list or the preview off, the tick does nothing and pic_index is kept.
         If ListView1.Items.Count = 0 Or dpf_on = False Then GoTo done
@@ -405,7 +405,7 @@ done:
 #Region "Transfer Button Section"
 #Region "Save Section"
 
-    Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
         ' With no file open yet, Save behaves as Save As.
         If open_file <> "" Then
             save_file(open_file)
@@ -436,16 +436,16 @@ done:
             dpf_FileList.AddFile(SaveFileDialog1.FileName)
             ' save_file has just set open_file to this name (unless it is the scratch tmp.tmp), so
             ' the title comes from the saved name.
-            Form.ActiveForm.Text = "DPF Manager - " + open_file.Substring(SaveFileDialog1.FileName.LastIndexOf("\") + 1)
+            Form.ActiveForm.Text = "DPF Manager - " + open_file.Substring(SaveFileDialog1.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
         End If
 
     End Sub
 
-    Private Sub btndpf_Click1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btndpf_Click1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btndpf.Click
         show_dpf()
     End Sub
 
-    Private Sub mnuShow_dpf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuShow_dpf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuShow_dpf.Click
         ' When the item is already checked, choosing it closes the preview instead of opening it.
         If mnuShow_dpf.Checked = False Then
             mnuShow_dpf.Checked = True
@@ -455,11 +455,11 @@ done:
         End If
     End Sub
 
-    Private Sub mnuOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOpen.Click
         Open_dpf_file()
     End Sub
 
-    Private Sub mnuSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSave.Click
         If open_file <> "" Then
             save_file(open_file)
         Else
@@ -509,7 +509,7 @@ done:
 
         ' A save to tmp.tmp in the app data folder is a scratch copy. It does not become open_file
         ' and leaves list_changed and the red background as they are.
-        If save_filename <> MyAppDataFolderPath + "\tmp.tmp" Then
+        If save_filename <> MyAppDataFolderPath + IO.Path.DirectorySeparatorChar & "tmp.tmp" Then
             open_file = save_filename
             background("green")
             list_changed = False
@@ -530,7 +530,7 @@ done:
 #End Region
 #Region "Open Section"
 
-    Private Sub btnOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOpen.Click
         Open_dpf_file()
     End Sub
 
@@ -566,7 +566,7 @@ done:
 
         ' The title follows open_file, whatever the load left in it.
         If open_file <> "" Then
-            Text = "DPF Manager List - " + open_file.Substring(open_file.LastIndexOf("\") + 1)
+            Text = "DPF Manager List - " + open_file.Substring(open_file.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
         Else
             Text = "DPF Manager List - not saved"
         End If

@@ -14,7 +14,7 @@ Partial Public Class frmMain
 
         ' Reloading the temporary file only redraws thumbnails. It is kept out of the recent-file
         ' list and does not become open_file.
-        If filename = MyAppDataFolderPath & "\tmp.tmp" Then
+        If filename = MyAppDataFolderPath & IO.Path.DirectorySeparatorChar & "tmp.tmp" Then
             Form.ActiveForm.Text = "DPF Manager - Redrawing thumbnails"
         Else
             dpf_FileList.AddFile(filename)
@@ -49,7 +49,7 @@ Partial Public Class frmMain
                 Call background("green")
             End If
         Else  'no existing list
-            If filename <> MyAppDataFolderPath & "\tmp.tmp" Then
+            If filename <> MyAppDataFolderPath & IO.Path.DirectorySeparatorChar & "tmp.tmp" Then
                 Me.open_file = filename
                 Call background("green")
             End If
@@ -131,7 +131,7 @@ Partial Public Class frmMain
 
         ' The title shows only the part after the last backslash.
         If open_file <> "" Then
-            Me.Text = "DPF Manager - " & open_file.Substring(open_file.LastIndexOf("\") + 1)
+            Me.Text = "DPF Manager - " & open_file.Substring(open_file.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
         Else
             Me.Text = "DPF Manager - List not saved"
         End If
@@ -338,7 +338,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' The stale entry is removed from the recent-file list before the message is shown.
     ''' </summary>
-    Private Sub dpf_filelist_OpenFile(ByVal filename As System.String)
+    Private Sub dpf_filelist_OpenFile(ByVal filename As System.String) Handles dpf_FileList.OpenFile
 
         If File.Exists(filename) Then
             open_file = filename
@@ -352,7 +352,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub btnClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClear.Click
         Dim response As MsgBoxResult = MessageBox.Show("Clear everything in the list?", "Are you sure?!!!", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
         If response = Windows.Forms.DialogResult.Yes Then
             clear_list()
@@ -405,11 +405,11 @@ Partial Public Class frmMain
         list_changed = False
     End Sub
 
-    Private Sub btnMagnify_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnMagnify_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMagnify.Click
         Call toggle_preview()
     End Sub
 
-    Private Sub mnuShow_magnifier_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuShow_magnifier_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuShow_magnifier.Click
         If mnuShow_magnifier.Checked = False Then
             mnuShow_magnifier.Checked = True
             Call toggle_preview()
@@ -518,7 +518,7 @@ Partial Public Class frmMain
         ListView1.Focus()
     End Sub
 
-    Private Sub Form1_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub Form1_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
         ' Settings are stored before exit_check runs, and e.Cancel is never set, so the form
         ' closes whatever the answer to the save prompt.
@@ -555,12 +555,12 @@ Partial Public Class frmMain
     Private Sub ListView1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
     End Sub
 
-    Private Sub mnuSetDest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuSetDest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSetDest.Click
         Dim form5 As New Form5
         form5.ShowDialog()
     End Sub
 
-    Private Sub mnuSaveAs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuSaveAs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSaveAs.Click
         Call Save_dpf_file_as()
 
     End Sub
@@ -583,7 +583,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Unlike btnClear_Click, this leaves the bookmarks and the bookmarks window as they are.
     ''' </summary>
-    Private Sub mnuClear_Click1(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnuClear_Click1(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuClear.Click
         Dim response As MsgBoxResult = MessageBox.Show("Clear everything in the list?", "Are you sure?!!!", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
         If response = Windows.Forms.DialogResult.Yes Then
             clear_list()
@@ -604,7 +604,7 @@ Partial Public Class frmMain
             Case Else
                 ' Any extension outside this list gets the placeholder picture from the startup
                 ' folder, so every file still receives a thumbnail. That picture must exist there.
-                If thumb_size > 0 Then ImageList1.Images.Add(resizeImage(Application.StartupPath & "\question.jpg"))
+                If thumb_size > 0 Then ImageList1.Images.Add(resizeImage(Application.StartupPath & IO.Path.DirectorySeparatorChar & "question.jpg"))
 
         End Select
 
@@ -687,7 +687,7 @@ Partial Public Class frmMain
 
     End Function
 
-    Private Sub mnuNoThumbs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNoThumbs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNoThumbs.Click
         Dim current As Integer
         current = ListView1.Items.Count
 
@@ -714,7 +714,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub mnuthmbsmall_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuthmbsmall_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuthmbsmall.Click
         Dim current As Integer
         current = ListView1.Items.Count
         mnuNoThumbs.Checked = False
@@ -736,7 +736,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub mnuthmbmed_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuthmbmed_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuthmbmed.Click
         Dim current As Integer
         current = ListView1.Items.Count
         mnuNoThumbs.Checked = False
@@ -758,7 +758,7 @@ Partial Public Class frmMain
     End Sub
 
 
-    Private Sub mnuthmblge_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuthmblge_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuthmblge.Click
         Dim current As Integer
         current = ListView1.Items.Count
         mnuNoThumbs.Checked = False

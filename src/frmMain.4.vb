@@ -12,8 +12,8 @@ Partial Public Class frmMain
     Public Shared frm7 As frmRotate
     Public Shared file_extensions As String
     Public Shared dest_size As Integer
-    Public new_file As Boolean
-    Public new_filename As String
+    Public Shared new_file As Boolean
+    Public Shared new_filename As String
     Private Shared success As Boolean
     Public Shared do_not_preview_mm As Boolean
 
@@ -32,7 +32,7 @@ Partial Public Class frmMain
 #Region "File menu - global"
 
     ' set thumbs to extra large
-    Private Sub mnuthmbxlge_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuthmbxlge_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuthmbxlge.Click
 
         Dim counter As Integer = Me.ListView1.Items.Count
         Me.mnuNoThumbs.Checked = False
@@ -76,7 +76,7 @@ Partial Public Class frmMain
 
         Try
             '' Save the current info to a temporary file
-            save_file(MyAppDataFolderPath & "\" & "tmp.tmp")
+            save_file(MyAppDataFolderPath & IO.Path.DirectorySeparatorChar & "tmp.tmp")
 
             ' clear the thumbnails
             clear_list()
@@ -86,7 +86,7 @@ Partial Public Class frmMain
             ' Restore the name and changed flag saved before the temp save and clear, so the
             ' reloaded list reports the earlier file and state, not the temp file.
             list_changed = original_status
-            LoadFile(MyAppDataFolderPath & "\" & "tmp.tmp")
+            LoadFile(MyAppDataFolderPath & IO.Path.DirectorySeparatorChar & "tmp.tmp")
 
             ' Red marks unsaved changes, green a list matching its file.
             If list_changed Then
@@ -96,7 +96,7 @@ Partial Public Class frmMain
             End If
 
             ' delete the temporary file
-            File.Delete(MyAppDataFolderPath & "\" & "tmp.tmp")
+            File.Delete(MyAppDataFolderPath & IO.Path.DirectorySeparatorChar & "tmp.tmp")
         Catch
             MessageBox.Show("Problem with re-size operation", "File problem", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -105,7 +105,7 @@ Partial Public Class frmMain
 #End Region
 
 
-    Private Sub ListView1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub ListView1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ListView1.KeyDown
         ' Marking every key handled stops the ListView's own navigation, so all movement comes
         ' from the code below.
         e.Handled = True
@@ -268,7 +268,7 @@ Partial Public Class frmMain
 
     '********************************************************************************
 
-    Private Sub Form1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub Form1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
 
         ' Alt+R - reset layout
         If e.KeyCode = Keys.R And e.Shift = False And e.Control = False And e.Alt Then
@@ -288,7 +288,7 @@ Partial Public Class frmMain
         file_type = file_type.ToLower
 
         Try
-            file_name = filename.Substring(1 + filename.LastIndexOf("\")).ToLower
+            file_name = filename.Substring(1 + filename.LastIndexOf(IO.Path.DirectorySeparatorChar)).ToLower
 
             ' this catches those files that begin with an underscore, as makes DPF Manager act funny!
             If Microsoft.VisualBasic.Left(file_name, 2) = "._" Or file_type = "db" Or file_type = "lnk" Or file_type = "ini" Or file_type = "ds_store" Or file_type = "_.Trashes" Then
@@ -306,11 +306,11 @@ Partial Public Class frmMain
                 Select Case file_type
 
                     Case "mp4", "mpg", "divx", "wmv", "avi", "mov", "mpeg", "3gp", "mpa", "asf"
-                        CreateThumbNail(Application.StartupPath & "\film.jpg")
+                        CreateThumbNail(Application.StartupPath & IO.Path.DirectorySeparatorChar & "film.jpg")
                         list_size += ti.FileSize
 
                     Case "mp3", "wav"
-                        CreateThumbNail(Application.StartupPath & "\music.jpg")
+                        CreateThumbNail(Application.StartupPath & IO.Path.DirectorySeparatorChar & "music.jpg")
                         list_size += ti.FileSize
 
                     Case "jpg", "jpeg", "bmp", "gif", "tif", "ico", "wmf"
@@ -326,7 +326,7 @@ Partial Public Class frmMain
 
                     Case Else
 
-                        CreateThumbNail(Application.StartupPath & "\question.jpg")
+                        CreateThumbNail(Application.StartupPath & IO.Path.DirectorySeparatorChar & "question.jpg")
                         list_size += ti.FileSize
                 End Select
 
@@ -441,7 +441,7 @@ Partial Public Class frmMain
 
     ' Fire up the DPF fixer to select a file
     ' When finished, reload new file if it was "save as"
-    Private Sub mnuDPFfix_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuDPFfix_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDPFfix.Click
         ' new_file and new_filename are public and read after the modal dialog returns. Resetting
         ' first stops a value from an earlier run triggering a reload.
         new_file = False
@@ -633,19 +633,19 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub btnRotate_right_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnRotate_right_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRotate_right.Click
 
         rotate("right")
 
     End Sub
-    Private Sub btnRotate_left_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnRotate_left_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRotate_left.Click
         rotate("left")
 
     End Sub
 
 #End Region
 
-    Private Sub mnuWMP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuWMP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWMP.Click
 
         If mnuWMP.Checked Then
             mnuWMP.Checked = False
@@ -657,7 +657,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub mnuPreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuPreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPreview.Click
 
         If mnuPreview.Checked = False Then
             mnuPreview.Checked = True
@@ -677,7 +677,7 @@ Partial Public Class frmMain
 
 #Region "About testing"
 
-    Private Sub mnuAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAbout.Click
         Dim about_form As New frmAbout
 
 
@@ -686,9 +686,9 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub mnuHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelp.Click
         Try
-            Dim pdfFilePath As String = Application.StartupPath & "\" & "DPF Manager Manual.pdf"
+            Dim pdfFilePath As String = Application.StartupPath & IO.Path.DirectorySeparatorChar & "DPF Manager Manual.pdf"
             System.Diagnostics.Process.Start(pdfFilePath)
         Catch
             MessageBox.Show("Can't find the manual file!", "File problem")
@@ -736,7 +736,7 @@ Partial Public Class frmMain
 
 #Region "Open destination check"
 
-    Private Sub mnuOpenDest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuOpenDest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOpenDest.Click
         Dim dst As String = file_destination
 
         ' With no destination set, the destination form is opened instead of a folder.

@@ -117,7 +117,7 @@ Partial Public Class frmMain
     ''' strFolderName is refreshed from file_destination because clear_destination and check_clashes
     ''' read it, not file_destination.
     ''' </summary>
-    Private Sub mnuClearDest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuClearDest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuClearDest.Click
         'deletes subfolders and files in folder
         'check if destination has been set
         strFolderName = file_destination
@@ -163,14 +163,14 @@ Partial Public Class frmMain
             ti = CType(lvi.Tag, TagItem)
             ' ti.FolderName carries a trailing backslash and GetDirectories paths do not. For
             ' example, "C:\Dest\B1" is compared as "C:\Dest\B1\".
-            If foldername & "\" = ti.FolderName Then
+            If foldername & IO.Path.DirectorySeparatorChar = ti.FolderName Then
                 Return True
             End If
         Next
         Return False 'OK to delete folder prior to copying files into it
     End Function
 
-    Private Sub mnuResetLayout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuResetLayout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuResetLayout.Click
         reset_layout()
         Return
     End Sub
@@ -268,7 +268,7 @@ Partial Public Class frmMain
     End Sub
 
 
-    Private Sub btnResetView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnResetView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnResetView.Click
         reset_layout()
     End Sub
 
@@ -391,7 +391,7 @@ Partial Public Class frmMain
     ''' A right click on empty background keeps the previous selected_lvi, so the context menu then
     ''' acts on the last item that was right-clicked.
     ''' </summary>
-    Private Sub ListView1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub ListView1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListView1.MouseDown
         'store clicked item for later use of context menu (unless on background)
         If e.Button = Windows.Forms.MouseButtons.Right Then
             Dim lvi As ListViewItem = ListView1.GetItemAt(e.X, e.Y)
@@ -408,7 +408,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub mnuOpenForEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuOpenForEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOpenForEdit.Click
         'open in paint or other appropriate program - depends on file association
         'process list by default opens in in Win Photos on dedicated screen
         If Not selected_lvi Is Nothing Then
@@ -425,7 +425,7 @@ Partial Public Class frmMain
         Return
     End Sub
 
-    Private Sub mnuOpenForMove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuOpenForMove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOpenForMove.Click
         'open expanded window with file selected (allows file to be moved)
         If Not selected_lvi Is Nothing Then
             Try
@@ -442,7 +442,7 @@ Partial Public Class frmMain
         Return
     End Sub
 
-    Private Sub mnuOpenWith_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuOpenWith_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOpenWith.Click
         If Not selected_lvi Is Nothing Then
             Try
                 ti = CType(selected_lvi.Tag, TagItem)
@@ -455,7 +455,7 @@ Partial Public Class frmMain
         Return
     End Sub
 
-    Private Sub btnBookMarks_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnBookMarks_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBookMarks.Click
         toggle_bookmark()
     End Sub
 
@@ -495,11 +495,11 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub mnuAddBkmk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuAddBkmk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAddBkmk.Click
         add_bookmark()
     End Sub
 
-    Private Sub btnAddBookmark_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnAddBookmark_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddBookmark.Click
         add_bookmark()
     End Sub
 
@@ -557,7 +557,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Only the first item whose FileName matches is selected, and the list scrolls to it.
     ''' </summary>
-    Private Sub frmBkMks_bookmark(ByVal file As String)
+    Private Sub frmBkMks_bookmark(ByVal file As String) Handles frmBkMks.bookmark
         'a file in bookmarks has been clicked - find it in Listview1 and enlarge (only if visible)
         lv1.SelectedItems.Clear()
         Dim i As Integer
@@ -599,7 +599,7 @@ Partial Public Class frmMain
     ''' The chosen size is stored in My.Settings and in font_size, and the three menu ticks stay
     ''' mutually exclusive.
     ''' </summary>
-    Private Sub mnuSmallFont_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuSmallFont_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSmallFont.Click
         Dim myFont As New Font(lv1.Font.FontFamily, small)
         lv1.Font = myFont
         My.Settings.font_size = small
@@ -609,7 +609,7 @@ Partial Public Class frmMain
         mnuLargeFont.Checked = False
     End Sub
 
-    Private Sub mnuMediumFont_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuMediumFont_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMediumFont.Click
         Dim myFont As New Font(lv1.Font.FontFamily, medium)
         lv1.Font = myFont
         My.Settings.font_size = medium
@@ -619,7 +619,7 @@ Partial Public Class frmMain
         mnuLargeFont.Checked = False
     End Sub
 
-    Private Sub mnuLargeFont_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuLargeFont_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLargeFont.Click
         Dim myFont As New Font(lv1.Font.FontFamily, large)
         lv1.Font = myFont
         My.Settings.font_size = large
@@ -644,7 +644,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Toggles the menu tick and stores the new state in My.Settings.
     ''' </summary>
-    Private Sub MnuDeleteRotatedFile_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuDeleteRotatedFile_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuDeleteRotatedFile.Click
         If MnuDeleteRotatedFile.Checked = False Then
             MnuDeleteRotatedFile.Checked = True
             My.Settings.frmMainMnu_Delete_Rotate = True

@@ -10,7 +10,7 @@ Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
 
-    Private Sub mnuExport_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnuExport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuExport.Click
 
         Dim export_form As New frmExportReport
         Dim i As Integer
@@ -70,7 +70,7 @@ Partial Public Class frmMain
         ' whole path as its "extension", so it counts as content.
         For Each strt In IO.Directory.GetFiles(strFolderName)
             m = info.GetFolder(strFolderName)
-            clash = (Strings.Left((strt.Substring(strt.LastIndexOf("\") + 1).ToLower), 2) <> "._") And _
+            clash = (Strings.Left((strt.Substring(strt.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1).ToLower), 2) <> "._") And _
                       (strt <> "") And _
                       ((strt.Substring(strt.LastIndexOf(".") + 1)).ToLower <> "db") And _
                       ((strt.Substring(strt.LastIndexOf(".") + 1)).ToLower <> "lnk") And _
@@ -89,7 +89,7 @@ Partial Public Class frmMain
             dir_count = True
         Next
         intCount = 0
-        dest_folder = strFolderName & "\"
+        dest_folder = strFolderName & IO.Path.DirectorySeparatorChar
         foldernamelist = New Collection
         clashlist = New Collection
 
@@ -140,7 +140,7 @@ Partial Public Class frmMain
                 For r = 1 To foldernamelist.Count
                     ' Listed folder names end in a backslash, so one is appended before the exact
                     ' string comparison.
-                    If foldernamelist(r) + "\" = ti.FolderName Then
+                    If foldernamelist(r) & IO.Path.DirectorySeparatorChar = ti.FolderName Then
                         clash = True
                         ' Only a clash with the destination folder itself sets do_not_delete, not
                         ' a clash with one of its subfolders.
@@ -210,7 +210,7 @@ Partial Public Class frmMain
     End Sub
 
 
-    Private Sub mnuPaste_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuPaste_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPaste.Click
         '++++++++++++++++++++++
         ' Paste images from Clipboard
         '++++++++++++++++++++++
@@ -391,13 +391,13 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub mnuImportFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuImportFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuImportFile.Click
         'import one file at a time into list
         ImportTheFiles()
     End Sub
 
 
-    Private Sub mnuImportFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuImportFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuImportFolder.Click
         'import all files in folder (and subfolders if wanted) into list
         ImportTheFolder()
     End Sub

@@ -1,5 +1,68 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmMain
     Inherits System.Windows.Forms.Form
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If components IsNot Nothing Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents FolderBrowserDialog1 As System.Windows.Forms.FolderBrowserDialog
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents MainMenu1 As System.Windows.Forms.MainMenu
+    Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem10 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem11 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem13 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem3 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem4 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem5 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem6 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem7 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem8 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem9 As System.Windows.Forms.MenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents btnAddFiles As System.Windows.Forms.Button
+    Friend WithEvents btnFolderImport As System.Windows.Forms.Button
+    Friend WithEvents btnMagnify As System.Windows.Forms.CheckBox
+    Friend WithEvents btnResetView As System.Windows.Forms.Button
+    Friend WithEvents btndpf As System.Windows.Forms.CheckBox
+    Friend WithEvents mnuAbout As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuAddBkmk As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuClearDest As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuDPFfix As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuExit As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuFile As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuFont As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuHelp As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuImportFile As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuImportFolder As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuOpen As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuOpenDest As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuOpenForEdit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuOpenForMove As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuOpenWith As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPaste As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuResetLayout As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSetDest As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSetMMPlayer As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuShow_magnifier As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuView As System.Windows.Forms.MenuItem
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
 
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
