@@ -1,7 +1,7 @@
 Module mdlUpdates
     ''' <summary>
     ''' Rewrites every stored device entry, moving exp_size values above 15 up by one. Each run
-    ''' shifts them again, and nothing here records that it ran.
+    ''' shifts them again, so frmMain's Load runs it once and records that in the options.
     ''' </summary>
     Public Sub Update163()
         Dim devices() As modMakeConfig.device_props

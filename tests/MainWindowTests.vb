@@ -9,6 +9,148 @@ Public Class MainWindowTests
             Assert.Equal(0, main.ListView1.Items.Count)
             Assert.Equal("Default", frmMain.current_devicename)
             Assert.Equal(800, frmMain.exp_width)
+            Assert.False(main.btnSave.Enabled)
+        Finally
+            CloseMain(main)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CommandLineImportsFilesFoldersAndLists()
+        Dim pics As String = NewFolder("pics")
+        Dim a As String = MakePicture(pics, "a.jpg", 40, 30)
+        Dim inner As String = NewFolder("inner")
+        Dim b As String = MakePicture(inner, "b.jpg", 40, 30)
+        Dim main As frmMain = StartMain(a, inner)
+        Try
+            Assert.Equal({a, b}, ListPaths(main))
+            Assert.True(main.btnTransferTo.Enabled)
+            Assert.True(frmMain.list_changed)
+        Finally
+            CloseMain(main)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ImportFilesAndFolderThroughTheirDialogs()
+        Dim pics As String = NewFolder("pics")
+        Dim a As String = MakePicture(pics, "a.jpg", 40, 30)
+        Dim b As String = MakePicture(pics, "b.jpg", 30, 40)
+        IO.File.WriteAllText(IO.Path.Combine(pics, "notes.ini"), "skipped")
+        Dim main As frmMain = StartMain()
+        Try
+            ChoosingFile(Sub() main.mnuImportFile.PerformClick(), """" & a & """ """ & b & """")
+            Assert.Equal({a, b}, ListPaths(main))
+            Assert.Equal("2", main.lblCount.Text)
+            Assert.True(main.mnuSave.Enabled)
+            main.FolderBrowserDialog1.SelectedPath = pics
+            Answering(Sub() main.btnFolderImport.PerformClick(), "OK")
+            Assert.Equal(4, main.ListView1.Items.Count)
+            Assert.Equal({a, b}, ListPaths(main).Skip(2).OrderBy(Function(p) p))
+        Finally
+            CloseMain(main)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SaveAsWritesTheListAndOpenReadsItBack()
+        Dim pics As String = NewFolder("pics")
+        Dim a As String = MakePicture(pics, "a.jpg", 40, 30)
+        Dim b As String = MakePicture(pics, "b.jpg", 40, 30)
+        Dim list As String = IO.Path.Combine(pics, "list.dpf")
+        Dim main As frmMain = StartMain(a, b)
+        Try
+            main.bookmarks.Add(b)
+            ChoosingFile(Sub() main.mnuSaveAs.PerformClick(), list)
+            Assert.Equal({"1,0,Default", a, b & "*"}, IO.File.ReadAllLines(list))
+            Assert.False(frmMain.list_changed)
+            Assert.Equal(list, frmMain.open_file)
+
+            Answering(Sub() main.btnClear.PerformClick(), "Yes")
+            Assert.Equal(0, main.ListView1.Items.Count)
+            ChoosingFile(Sub() main.mnuOpen.PerformClick(), list)
+            Assert.Equal({a, b}, ListPaths(main))
+            Assert.Equal({b}, main.bookmarks.Cast(Of String))
+            Assert.Contains("list.dpf", main.mnuFile.MenuItems.Cast(Of MenuItem).Select(Function(m) m.Text).First(Function(t) t.StartsWith("&1")))
+        Finally
+            CloseMain(main)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ReorderButtonsMoveTheSelection()
+        Dim pics As String = NewFolder("pics")
+        Dim p = {"a", "b", "c", "d"}.Select(Function(n) MakePicture(pics, n & ".jpg", 20, 20)).ToArray()
+        Dim main As frmMain = StartMain(p)
+        Dim order = Function() String.Join("", ListPaths(main).Select(Function(x) IO.Path.GetFileNameWithoutExtension(x)))
+        Try
+            main.ListView1.Items(2).Selected = True
+            main.btnTop.PerformClick()
+            Assert.Equal("cabd", order())
+            main.btnDown.PerformClick()
+            Assert.Equal("acbd", order())
+            main.btnBottom.PerformClick()
+            Assert.Equal("abdc", order())
+            main.btnUp.PerformClick()
+            Assert.Equal("abcd", order())
+            Assert.True(main.ListView1.Items(2).Selected)
+        Finally
+            CloseMain(main)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DeleteRemovesTheSelectionAndSelectsTheNext()
+        Dim pics As String = NewFolder("pics")
+        Dim p = {"a", "b", "c"}.Select(Function(n) MakePicture(pics, n & ".jpg", 20, 20)).ToArray()
+        Dim main As frmMain = StartMain(p)
+        Try
+            main.ListView1.Items(1).Selected = True
+            main.btnDelete.PerformClick()
+            Assert.Equal({p(0), p(2)}, ListPaths(main))
+            Assert.True(main.ListView1.Items(1).Selected)
+            Assert.True(IO.File.Exists(p(1)))
+            main.ListView1.Items(0).Selected = True
+            Answering(Sub() main.btnDelete.PerformClick(), "No")
+            Assert.Equal(2, main.ListView1.Items.Count)
+        Finally
+            CloseMain(main)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RotateWritesARotatedCopyInPlaceOfTheItem()
+        Dim pics As String = NewFolder("pics")
+        Dim a As String = MakePicture(pics, "a.jpg", 20, 20)
+        Dim b As String = MakePicture(pics, "b.jpg", 60, 40)
+        Dim main As frmMain = StartMain(a, b)
+        Try
+            main.ListView1.Items(1).Selected = True
+            main.btnRotate_right.PerformClick()
+            Dim rotated As String = IO.Path.Combine(pics, "(Rotated) b.jpg")
+            Assert.Equal({a, rotated}, ListPaths(main))
+            Using img As Image = Image.FromFile(rotated)
+                Assert.Equal(New Size(40, 60), img.Size)
+            End Using
+            Assert.True(IO.File.Exists(b))
+        Finally
+            CloseMain(main)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ThumbnailSizeChangeKeepsTheList()
+        Dim pics As String = NewFolder("pics")
+        Dim p = {"a", "b"}.Select(Function(n) MakePicture(pics, n & ".jpg", 30, 20)).ToArray()
+        Dim main As frmMain = StartMain(p)
+        Try
+            main.mnuthmbsmall.PerformClick()
+            Assert.Equal(p, ListPaths(main))
+            Assert.Equal(New Size(27, 18), main.ImageList1.ImageSize)
+            Assert.Equal(2, main.ImageList1.Images.Count)
+            Assert.True(frmMain.list_changed)
+            Assert.False(IO.File.Exists(IO.Path.Combine(frmMain.MyAppDataFolderPath, "tmp.tmp")))
+            Assert.Equal("1", ConfigOpt.GetOption("thumbsize"))
         Finally
             CloseMain(main)
         End Try

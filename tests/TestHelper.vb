@@ -30,7 +30,12 @@ Public Module TestHelper
         Next
         Dim main As New frmMain
         main.Show()
-        Application.DoEvents()
+        ' The window manager activates the window a moment later, as on a desktop.
+        Dim shown As Date = Now
+        Do While Form.ActiveForm IsNot main And Now < shown.AddSeconds(3)
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
         no_in_files = 0
         Return main
     End Function
@@ -123,4 +128,31 @@ Public Module TestHelper
         Next
         Return paths
     End Function
+
+    ''' <summary>
+    ''' Types this text into the file name box of the next Open or Save dialog that opens while
+    ''' action runs, and accepts it. Several files are given as "a" "b".
+    ''' </summary>
+    Public Sub ChoosingFile(ByVal action As Action, ByVal text As String)
+        Dim done As Boolean
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   If done Then Return
+                                   For Each f As Form In OpenForms()
+                                       If Not f.GetType().FullName.EndsWith("DialogForm") OrElse Not f.Visible Then Continue For
+                                       Dim name_box As ComboBox = f.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                                       name_box.Text = text
+                                       done = True
+                                       FindButton(f, If(FindButton(f, "Open") Is Nothing, "Save", "Open")).PerformClick()
+                                       Return
+                                   Next
+                               End Sub
+        timer.Start()
+        Try
+            action()
+        Finally
+            timer.Stop()
+            timer.Dispose()
+        End Try
+    End Sub
 End Module
