@@ -436,7 +436,7 @@ done:
             dpf_FileList.AddFile(SaveFileDialog1.FileName)
             ' save_file has just set open_file to this name (unless it is the scratch tmp.tmp), so
             ' the title comes from the saved name.
-            Form.ActiveForm.Text = "DPF Manager - " + open_file.Substring(SaveFileDialog1.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
+            Me.Text = "DPF Manager - " + open_file.Substring(SaveFileDialog1.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
         End If
 
     End Sub

@@ -15,7 +15,7 @@ Partial Public Class frmMain
         ' Reloading the temporary file only redraws thumbnails. It is kept out of the recent-file
         ' list and does not become open_file.
         If filename = MyAppDataFolderPath & IO.Path.DirectorySeparatorChar & "tmp.tmp" Then
-            Form.ActiveForm.Text = "DPF Manager - Redrawing thumbnails"
+            Me.Text = "DPF Manager - Redrawing thumbnails"
         Else
             dpf_FileList.AddFile(filename)
             Me.open_file = filename
@@ -549,6 +549,7 @@ Partial Public Class frmMain
         ConfigOpt.SetOption("frm_dpf_x", frm3.Location.X.ToString)
         ConfigOpt.SetOption("frm_dpf_y", frm3.Location.Y.ToString)
         ConfigOpt.Store()
+        My.Settings.Save()
         Call exit_check()
     End Sub
 

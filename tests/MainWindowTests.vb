@@ -4,6 +4,7 @@ Public Class MainWindowTests
         Dim main As frmMain = StartMain()
         Try
             Assert.Equal("9", ConfigOpt.GetOption("no_devices"))
+            Assert.Equal("True", ConfigOpt.GetOption("update163"))
             Assert.StartsWith("Backup%", ConfigOpt.GetOption("device8"))
             Assert.True(IO.File.Exists(IO.Path.Combine(frmMain.MyAppDataFolderPath, "Option.cfg")))
             Assert.Equal(0, main.ListView1.Items.Count)
@@ -71,7 +72,12 @@ Public Class MainWindowTests
             ChoosingFile(Sub() main.mnuOpen.PerformClick(), list)
             Assert.Equal({a, b}, ListPaths(main))
             Assert.Equal({b}, main.bookmarks.Cast(Of String))
-            Assert.Contains("list.dpf", main.mnuFile.MenuItems.Cast(Of MenuItem).Select(Function(m) m.Text).First(Function(t) t.StartsWith("&1")))
+
+            Answering(Sub() main.btnClear.PerformClick(), "Yes")
+            Dim recent As MenuItem = main.mnuFile.MenuItems.Cast(Of MenuItem).First(Function(m) m.Text.StartsWith("&1"))
+            Assert.EndsWith("list.dpf", recent.Text)
+            recent.PerformClick()
+            Assert.Equal({a, b}, ListPaths(main))
         Finally
             CloseMain(main)
         End Try
@@ -154,5 +160,16 @@ Public Class MainWindowTests
         Finally
             CloseMain(main)
         End Try
+    End Sub
+    <Fact>
+    Public Sub ExitOffersToSaveAChangedList()
+        Dim pics As String = NewFolder("pics")
+        Dim a As String = MakePicture(pics, "a.jpg", 20, 20)
+        Dim list As String = IO.Path.Combine(pics, "exit.dpf")
+        Dim main As frmMain = StartMain(a)
+        frmMain.open_file = list
+        Assert.Equal({"Check save"}, Answering(Sub() main.mnuExit.PerformClick(), "Yes"))
+        Assert.True(main.IsDisposed)
+        Assert.Equal({"0,0,Default", a}, IO.File.ReadAllLines(list))
     End Sub
 End Class
