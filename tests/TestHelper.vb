@@ -75,19 +75,25 @@ Public Module TestHelper
     Public Function Answering(ByVal action As Action, ParamArray buttons As String()) As List(Of String)
         Dim answered As New List(Of String)
         Dim before As List(Of Form) = OpenForms()
+        WhileRunning(action, Sub()
+                                 If answered.Count >= buttons.Length Then Return
+                                 For Each f As Form In OpenForms()
+                                     If before.Contains(f) OrElse Not f.Visible Then Continue For
+                                     Dim b As Button = FindButton(f, buttons(answered.Count))
+                                     If b IsNot Nothing Then
+                                         answered.Add(f.Text)
+                                         b.PerformClick()
+                                         Return
+                                     End If
+                                 Next
+                             End Sub)
+        Return answered
+    End Function
+
+    ''' <summary>Runs action while a timer calls tick every 100 ms on this thread.</summary>
+    Public Sub WhileRunning(ByVal action As Action, ByVal tick As Action)
         Dim timer As New Timer With {.Interval = 100}
-        AddHandler timer.Tick, Sub()
-                                   If answered.Count >= buttons.Length Then Return
-                                   For Each f As Form In OpenForms()
-                                       If before.Contains(f) OrElse Not f.Visible Then Continue For
-                                       Dim b As Button = FindButton(f, buttons(answered.Count))
-                                       If b IsNot Nothing Then
-                                           answered.Add(f.Text)
-                                           b.PerformClick()
-                                           Return
-                                       End If
-                                   Next
-                               End Sub
+        AddHandler timer.Tick, Sub() tick()
         timer.Start()
         Try
             action()
@@ -95,8 +101,7 @@ Public Module TestHelper
             timer.Stop()
             timer.Dispose()
         End Try
-        Return answered
-    End Function
+    End Sub
 
     Public Function FindButton(ByVal parent As Control, ByVal caption As String) As Button
         For Each c As Control In parent.Controls
@@ -135,24 +140,16 @@ Public Module TestHelper
     ''' </summary>
     Public Sub ChoosingFile(ByVal action As Action, ByVal text As String)
         Dim done As Boolean
-        Dim timer As New Timer With {.Interval = 100}
-        AddHandler timer.Tick, Sub()
-                                   If done Then Return
-                                   For Each f As Form In OpenForms()
-                                       If Not f.GetType().FullName.EndsWith("DialogForm") OrElse Not f.Visible Then Continue For
-                                       Dim name_box As ComboBox = f.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
-                                       name_box.Text = text
-                                       done = True
-                                       FindButton(f, If(FindButton(f, "Open") Is Nothing, "Save", "Open")).PerformClick()
-                                       Return
-                                   Next
-                               End Sub
-        timer.Start()
-        Try
-            action()
-        Finally
-            timer.Stop()
-            timer.Dispose()
-        End Try
+        WhileRunning(action, Sub()
+                                 If done Then Return
+                                 For Each f As Form In OpenForms()
+                                     If Not f.GetType().FullName.EndsWith("DialogForm") OrElse Not f.Visible Then Continue For
+                                     Dim name_box As ComboBox = f.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                                     name_box.Text = text
+                                     done = True
+                                     FindButton(f, If(FindButton(f, "Open") Is Nothing, "Save", "Open")).PerformClick()
+                                     Return
+                                 Next
+                             End Sub)
     End Sub
 End Module
