@@ -153,7 +153,7 @@ Public Class MainWindowTests
             main.mnuthmbsmall.PerformClick()
             Assert.Equal(p, ListPaths(main))
             Assert.Equal(New Size(27, 18), main.ImageList1.ImageSize)
-            Assert.Equal(2, main.ImageList1.Images.Count)
+            Assert.Equal(New Size(27, 18), main.ImageList1.Images(main.ListView1.Items(1).ImageIndex).Size)
             Assert.True(frmMain.list_changed)
             Assert.False(IO.File.Exists(IO.Path.Combine(frmMain.MyAppDataFolderPath, "tmp.tmp")))
             Assert.Equal("1", ConfigOpt.GetOption("thumbsize"))
