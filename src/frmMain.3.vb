@@ -21,15 +21,18 @@ Partial Public Class frmMain
             Me.open_file = filename
             Me.Text = "DPF Manager - Loading File(s)"
         End If
-        ' Bookmarks are cleared even when the user then chooses to add to the current list. Only
-        ' the bookmarks of the file being read are collected.
-        Me.bookmarks.Clear()
+        ' Bookmarks are cleared with the list they belong to: not when the user then chooses to
+        ' add to the current list.
+        If ListView1.Items.Count = 0 Or Me.new_file = True Then Me.bookmarks.Clear()
         If ListView1.Items.Count > 0 Then ' we have an existing list
             ' When new_file is set, the current list is replaced without asking.
             If Me.new_file = False Then 'load file(s) into current list
                 Dim response As MsgBoxResult = MessageBox.Show("Add to the current list?", "What do you want to do?", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
                 If response = Windows.Forms.DialogResult.No Then
                     Call clear_list()
+                    Me.bookmarks.Clear()
+                    ' Disposed, not closed, so bookmarks_visible is kept and the new window is shown below.
+                    frmBkMks.Dispose()
                     frmBkMks = New frmBookmarks
                     Me.image_to_show = 0
                     Me.list_changed = False
@@ -357,9 +360,10 @@ Partial Public Class frmMain
         If response = Windows.Forms.DialogResult.Yes Then
             clear_list()
             bookmarks.Clear()
-            ' The old bookmarks window is closed and replaced, so the new window starts empty. It
-            ' is shown only if bookmarks are visible.
-            frmBkMks.Close()
+            ' The old bookmarks window is replaced, so the new window starts empty. It is disposed,
+            ' not closed, which would clear bookmarks_visible; the new one is shown only if bookmarks
+            ' are visible.
+            frmBkMks.Dispose()
             frmBkMks = New frmBookmarks
             If bookmarks_visible = True Then frmBkMks.Show()
             Me.Focus()
