@@ -172,6 +172,7 @@ Partial Class Form5
         '
         'CheckedListBox1
         '
+        Me.CheckedListBox1.IntegralHeight = False
         Me.CheckedListBox1.Location = New System.Drawing.Point(431, 70)
         Me.CheckedListBox1.Name = "CheckedListBox1"
         Me.CheckedListBox1.Size = New System.Drawing.Size(240, 229)

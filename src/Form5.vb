@@ -57,7 +57,7 @@ Public Class Form5
     ''' <summary>
     ''' Devices up to this index are the built-in set and keep the Delete button disabled.
     ''' </summary>
-    Shared no_default_devices As Integer = 14
+    Shared no_default_devices As Integer = 8
     Shared no_devices As Integer
     ''' <summary>
     ''' This stays False while Form5_Load sets controls, so handlers fired by those assignments do
@@ -72,6 +72,7 @@ Public Class Form5
     Shared current_device As Integer
     Private WithEvents frmEdit As frmEditFileList
     Private WithEvents frmDevice As Form13
+    Private list_height As Integer
     Private Sub Form5_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         TextBox1.Text = frmMain.file_destination
         loaded = False
@@ -177,6 +178,7 @@ Public Class Form5
             ' visible.
             CheckedListBox1.Height = Me.Height - 110
         End If
+        list_height = CheckedListBox1.Height
         load_all_devices()
         ' The "no_devices" and "current_device" options must hold numbers; Integer.Parse throws on
         ' a missing value.
@@ -186,7 +188,7 @@ Public Class Form5
         ' initial device is applied.
         cbxDevice.SelectedIndex = current_device
         old_device = current_device
-        ' Indices 0 to no_default_devices, which is 15 entries, are built-in and cannot be
+        ' Indices 0 to no_default_devices, which is 9 entries, are built-in and cannot be
         ' deleted.
         If cbxDevice.SelectedIndex <= no_default_devices Then
             btnDelete.Enabled = False
@@ -666,10 +668,10 @@ Public Class Form5
         Dim crit_size As Integer
         Dim adj As Integer
         If no_sels > 12 Then
-            ' Worked example: 15 items give 199 + 3 × 13 = 238 pixels. The form grows by the same
-            ' amount as the list box.
+            ' Worked example: 15 items give 199 + 3 × 13 = 238 pixels, or the list's height at load
+            ' if that is more. The form grows by the same amount as the list box.
             crit_size = 199 + (CheckedListBox1.Items.Count - 12) * 13
-            adj = crit_size - CheckedListBox1.Height
+            adj = Math.Max(list_height, crit_size) - CheckedListBox1.Height
             CheckedListBox1.Height = CheckedListBox1.Height + adj
             Me.Size = New Size(Me.Width, Me.Height + adj)
             Me.Refresh()
@@ -684,10 +686,10 @@ Public Class Form5
         Dim adj As Integer
         If no_sels > 12 Then
             crit_size = 199 + (CheckedListBox1.Items.Count - 12) * 13
-            adj = crit_size - CheckedListBox1.Height
+            adj = Math.Max(list_height, crit_size) - CheckedListBox1.Height
             CheckedListBox1.Height = CheckedListBox1.Height + adj
-            ' The list box never shrinks below 199 pixels. Only the downward resize records the
-            ' form height for the next Form5_Load.
+            ' The list box never shrinks below its height at load, nor below 199 pixels. Only the
+            ' downward resize records the form height for the next Form5_Load.
             If CheckedListBox1.Height < 199 Then
                 adj = 0
                 CheckedListBox1.Height = 199
@@ -704,12 +706,13 @@ Public Class Form5
         ' increments the checklist string numbers if a new item is added in the middle of the list
         Dim no_devices As Integer = Integer.Parse(ConfigOpt.GetOption("no_devices")) - 1
         Dim devicestring As String
+        loaded = False
         For k As Integer = 0 To no_devices
             devicestring = ConfigOpt.GetOption("device" & k)
             Dim newstring As String = ""
-            ' This drops the first nine %-delimited fields. The field that follows is parsed as a
-            ' comma-terminated list of list indices.
-            For t As Integer = 1 To 9
+            ' This drops the first ten %-delimited fields. The field that follows, the check
+            ' string, is parsed as a comma-terminated list of list indices.
+            For t As Integer = 1 To 10
                 devicestring = devicestring.Substring(devicestring.IndexOf("%") + 1)
             Next
             Dim newCheckString As String = Microsoft.VisualBasic.Left(devicestring, devicestring.IndexOf("%"))
@@ -733,10 +736,12 @@ Public Class Form5
                 newCheckString = newCheckString.Substring(newCheckString.IndexOf(",") + 1)
             End While
             ' Every stored device is rewritten, because inserting or removing a file type shifts
-            ' the indices saved for all of them. The current device is reloaded afterwards.
+            ' the indices saved for all of them. loaded is False, so save_device keeps each device's
+            ' own fields instead of the dialog's. The current device is reloaded afterwards.
             devices(k).checkstring = newstring
             save_device(k)
         Next
+        loaded = True
     load_device(current_device)    
     End Sub
 

@@ -1,0 +1,186 @@
+''' <summary>Destination > Options (Form5) with its New device and file type dialogs, About, and Paste.</summary>
+Public Class OptionsTests
+    ''' <summary>
+    ''' Runs action; each new form of type T that shows meanwhile is handed to answer. A failure
+    ''' inside answer closes that form, so a modal one returns, and is thrown afterwards. The forms
+    ''' are disposed at the end: the program keeps its closed dialogs, and Mono's finalizer of an
+    ''' owned form can fail at unload (GDI+ InvalidParameter), failing the run.
+    ''' </summary>
+    Private Sub Handling(Of T As Form)(ByVal action As Action, ByVal answer As Action(Of T))
+        Dim done As New List(Of Form)
+        Dim failure As Exception = Nothing
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   ' Form5's Load runs Application.DoEvents, so the timer can tick inside a Load.
+                                   If New StackTrace().GetFrames().Any(Function(fr) fr.GetMethod().Name = "OnLoad") Then Return
+                                   For Each f As T In OpenForms().OfType(Of T)()
+                                       If done.Contains(f) OrElse Not f.Visible Then Continue For
+                                       done.Add(f)
+                                       Try
+                                           answer(f)
+                                       Catch ex As Exception
+                                           failure = ex
+                                           f.Close()
+                                       End Try
+                                   Next
+                               End Sub
+        timer.Start()
+        Try
+            action()
+        Finally
+            timer.Stop()
+            timer.Dispose()
+            done.ForEach(Sub(f) f.Dispose())
+        End Try
+        Assert.True(done.Count > 0, GetType(T).Name & " never showed")
+        If failure IsNot Nothing Then Throw failure
+    End Sub
+
+    Private Function StoredDevices() As List(Of String)
+        Return Enumerable.Range(0, CInt(ConfigOpt.GetOption("no_devices"))).Select(Function(k) ConfigOpt.GetOption("device" & k)).ToList()
+    End Function
+
+    <Fact>
+    Public Sub ChoosingADeviceFillsTheFieldsAndOKStoresIt()
+        Dim main As frmMain = StartMain()
+        Try
+            Handling(Of Form5)(Sub() main.mnuSetDest.PerformClick(),
+                Sub(f5)
+                    f5.cbxDevice.SelectedIndex = 2
+                    Assert.Equal(720D, f5.nudWidth.Value)
+                    Assert.Equal(540D, f5.nudHeight.Value)
+                    Assert.Equal({0, 1}, f5.CheckedListBox1.CheckedIndices.Cast(Of Integer)())
+                    f5.btnOK.PerformClick()
+                End Sub)
+            Assert.Equal("Philips DPF", frmMain.current_devicename)
+            Assert.Equal(2, frmMain.current_device)
+            Assert.Equal(720, frmMain.exp_width)
+            Assert.EndsWith("jpgbmp", frmMain.file_extensions)
+            Assert.Equal("2", ConfigOpt.GetOption("current_device"))
+            Assert.Contains("current_device=2", IO.File.ReadAllLines(IO.Path.Combine(frmMain.MyAppDataFolderPath, "Option.cfg")))
+        Finally
+            CloseMain(main)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub NewAddsADeviceRefusingAnEmptyNameAndDeleteRemovesIt()
+        Dim main As frmMain = StartMain()
+        Try
+            Handling(Of Form5)(Sub() main.mnuSetDest.PerformClick(),
+                Sub(f5)
+                    Handling(Of Form13)(Sub() f5.btnNew.PerformClick(),
+                        Sub(d)
+                            Assert.Equal({"New Device"}, Answering(Sub() d.btnOK.PerformClick(), "OK"))
+                            Assert.True(d.Visible, "Form13 closed")
+                            d.txtName.Text = "My Frame"
+                            d.btnOK.PerformClick()
+                        End Sub)
+                    Assert.Equal("10", ConfigOpt.GetOption("no_devices"))
+                    Assert.StartsWith("My Frame%3%800%600%", ConfigOpt.GetOption("device9"))
+                    Assert.Equal("My Frame", f5.cbxDevice.Text)
+                    Assert.True(f5.btnDelete.Enabled, "Delete disabled")
+                    Assert.Equal({"Device Deletion"}, Answering(Sub() f5.btnDelete.PerformClick(), "Yes"))
+                    Assert.Equal("9", ConfigOpt.GetOption("no_devices"))
+                    Assert.Equal(9, f5.cbxDevice.Items.Count)
+                    f5.btnCancel.PerformClick()
+                End Sub)
+        Finally
+            CloseMain(main)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AddingAndRemovingATypeRenumbersEveryDevicesCheckedTypes()
+        Dim main As frmMain = StartMain()
+        Try
+            Dim before As List(Of String) = StoredDevices()
+            Handling(Of Form5)(Sub() main.mnuSetDest.PerformClick(),
+                Sub(f5)
+                    Dim height As Integer = f5.Height
+                    f5.btnEdit.PerformClick()
+                    Dim ed As frmEditFileList = OpenForms().OfType(Of frmEditFileList).Single()
+                    ed.lstTypes.SelectedIndex = 1
+                    ed.txtExtension.Text = "png"
+                    ed.txtDescription.Text = "Portable Network Graphics"
+                    ed.btnAdd.PerformClick()
+                    Assert.Equal("(*.png) - Portable Network Graphics", f5.CheckedListBox1.Items(1))
+                    Assert.Equal("(*.*) - Anything", f5.CheckedListBox1.Items(13))
+                    Dim renumbered As String() = {"13,", "13,", "0,2,", "0,2,8,", "0,8,", "0,8,", "0,8,", "0,8,", "0,8,"}
+                    Dim after As List(Of String) = StoredDevices()
+                    For k As Integer = 0 To 8
+                        Dim fields As String() = before(k).Split("%"c)
+                        fields(10) = renumbered(k)
+                        Assert.Equal(String.Join("%", fields), after(k))
+                    Next
+                    ed.lstTypes.SelectedIndex = 1
+                    ed.btnRemove.PerformClick()
+                    Assert.False(ed.btnRemove.Enabled)
+                    Assert.Equal(before, StoredDevices())
+                    Assert.Equal(13, ed.lstTypes.Items.Count)
+                    Assert.Equal(height, f5.Height)
+                    f5.btnCancel.PerformClick()
+                End Sub)
+        Finally
+            CloseMain(main)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AboutShowsTheVersion()
+        Dim main As frmMain = StartMain()
+        Try
+            main.mnuAbout.PerformClick()
+            Dim about As frmAbout = OpenForms().OfType(Of frmAbout).Single()
+            Assert.Equal("Version 1.6.3", about.lblVersion.Text)
+            about.btnOK.PerformClick()
+            Assert.True(about.IsDisposed)
+        Finally
+            CloseMain(main)
+        End Try
+    End Sub
+
+    Private Sub CopyFiles(ByVal ParamArray files As String())
+        Dim list As New Specialized.StringCollection
+        list.AddRange(files)
+        Clipboard.SetFileDropList(list)
+    End Sub
+
+    <Fact>
+    Public Sub PasteWithoutASelectionAppends()
+        Dim folder As String = NewFolder("paste")
+        Dim a As String = MakePicture(folder, "a.jpg", 40, 30)
+        Dim b As String = MakePicture(folder, "b.jpg", 40, 30)
+        Dim main As frmMain = StartMain(a)
+        Try
+            CopyFiles(b)
+            main.mnuPaste.PerformClick()
+            Assert.Equal({a, b}, ListPaths(main))
+        Finally
+            CloseMain(main)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub PasteAboveOrBelowTheSelection()
+        Dim folder As String = NewFolder("paste")
+        Dim a As String = MakePicture(folder, "a.jpg", 40, 30)
+        Dim b As String = MakePicture(folder, "b.jpg", 40, 30)
+        Dim c As String = MakePicture(folder, "c.jpg", 40, 30)
+        Dim d As String = MakePicture(folder, "d.jpg", 40, 30)
+        Dim main As frmMain = StartMain(a, b)
+        Try
+            CopyFiles(c)
+            main.ListView1.Items(1).Selected = True
+            Assert.Equal({"Add photos from Clipboard"}, Answering(Sub() main.mnuPaste.PerformClick(), "Above"))
+            Assert.Equal({a, c, b}, ListPaths(main))
+            CopyFiles(d)
+            main.ListView1.SelectedItems.Clear()
+            main.ListView1.Items(0).Selected = True
+            Answering(Sub() main.mnuPaste.PerformClick(), "Below")
+            Assert.Equal({a, d, c, b}, ListPaths(main))
+        Finally
+            CloseMain(main)
+        End Try
+    End Sub
+End Class
