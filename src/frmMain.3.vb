@@ -44,6 +44,7 @@ Partial Public Class frmMain
                 End If
             Else ' clear current list and load dpf file
                 Me.clear_list()
+                Me.open_file = filename
                 Me.image_to_show = 0
                 Me.list_changed = False
                 Call background("green")

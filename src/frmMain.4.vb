@@ -456,6 +456,7 @@ Partial Public Class frmMain
         If new_file = True Then
             open_file = new_filename
             LoadFile(new_filename)
+            new_file = False
         End If
         Me.BringToFront()
     End Sub
@@ -473,6 +474,7 @@ Partial Public Class frmMain
         If new_file = True Then
             open_file = new_filename
             LoadFile(new_filename)
+            new_file = False
         End If
         Me.BringToFront()
 
