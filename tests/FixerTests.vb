@@ -11,27 +11,19 @@ Public Class FixerTests
         Dim context As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
         Dim done As Integer = 0
         Dim idle As Integer = 0
-        Dim timer As New Timer With {.Interval = 100}
-        AddHandler timer.Tick, Sub()
-                                   If done >= steps.Length Then Return
-                                   Dim work As Action = steps(done)()
-                                   If work Is Nothing Then
-                                       ' A window that never comes: close the top one so the test ends.
-                                       idle += 1
-                                       If idle Mod 100 = 0 Then OpenForms().Last().Close()
-                                       Return
-                                   End If
-                                   idle = 0
-                                   done += 1
-                                   context.Post(Sub(state) work(), Nothing)
-                               End Sub
-        timer.Start()
-        Try
-            action()
-        Finally
-            timer.Stop()
-            timer.Dispose()
-        End Try
+        WhileRunning(action, Sub()
+                                 If done >= steps.Length Then Return
+                                 Dim work As Action = steps(done)()
+                                 If work Is Nothing Then
+                                     ' A window that never comes: close the top one so the test ends.
+                                     idle += 1
+                                     If idle Mod 100 = 0 Then OpenForms().Last().Close()
+                                     Return
+                                 End If
+                                 idle = 0
+                                 done += 1
+                                 context.Post(Sub(state) work(), Nothing)
+                             End Sub)
         Return done
     End Function
 

@@ -9,27 +9,22 @@ Public Class OptionsTests
     Private Sub Handling(Of T As Form)(ByVal action As Action, ByVal answer As Action(Of T))
         Dim done As New List(Of Form)
         Dim failure As Exception = Nothing
-        Dim timer As New Timer With {.Interval = 100}
-        AddHandler timer.Tick, Sub()
-                                   ' Form5's Load runs Application.DoEvents, so the timer can tick inside a Load.
-                                   If New StackTrace().GetFrames().Any(Function(fr) fr.GetMethod().Name = "OnLoad") Then Return
-                                   For Each f As T In OpenForms().OfType(Of T)()
-                                       If done.Contains(f) OrElse Not f.Visible Then Continue For
-                                       done.Add(f)
-                                       Try
-                                           answer(f)
-                                       Catch ex As Exception
-                                           failure = ex
-                                           f.Close()
-                                       End Try
-                                   Next
-                               End Sub
-        timer.Start()
         Try
-            action()
+            WhileRunning(action, Sub()
+                                     ' Form5's Load runs Application.DoEvents, so the timer can tick inside a Load.
+                                     If New StackTrace().GetFrames().Any(Function(fr) fr.GetMethod().Name = "OnLoad") Then Return
+                                     For Each f As T In OpenForms().OfType(Of T)()
+                                         If done.Contains(f) OrElse Not f.Visible Then Continue For
+                                         done.Add(f)
+                                         Try
+                                             answer(f)
+                                         Catch ex As Exception
+                                             failure = ex
+                                             f.Close()
+                                         End Try
+                                     Next
+                                 End Sub)
         Finally
-            timer.Stop()
-            timer.Dispose()
             done.ForEach(Sub(f) f.Dispose())
         End Try
         Assert.True(done.Count > 0, GetType(T).Name & " never showed")
