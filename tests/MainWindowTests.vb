@@ -139,6 +139,11 @@ Public Class MainWindowTests
                 Assert.Equal(New Size(40, 60), img.Size)
             End Using
             Assert.True(IO.File.Exists(b))
+
+            main.MnuDeleteRotatedFile.PerformClick()
+            main.btnDelete.PerformClick()
+            Assert.Equal({a}, ListPaths(main))
+            Assert.False(IO.File.Exists(rotated))
         Finally
             CloseMain(main)
         End Try
