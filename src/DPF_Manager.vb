@@ -28,8 +28,6 @@ Public Class ImageFile
     Private Shared property36867 As System.Drawing.Imaging.PropertyItem
     Private Shared property36868 As System.Drawing.Imaging.PropertyItem
 
-    Public Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Long)
-
     Sub New(ByVal strFullFilename As String, ByVal strFolderName As String, ByVal intWidth As Integer, ByVal intHeight As Integer, ByVal intFileNumber As Integer)
 
         Dim originalImage As Image = Image.FromFile(strFullFilename)
@@ -46,7 +44,6 @@ Public Class ImageFile
         Dim image_file_list As New List(Of String)
         Dim grPhoto As Graphics
         Dim Old_Date_as_String As String
-        Dim New_date_as_String As String
         Dim object_enc As System.Text.Encoding
 
         Filename = strFullFilename.Substring(strFullFilename.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
@@ -62,7 +59,7 @@ Public Class ImageFile
 
         ' With this size option the passed width and height are ignored, and the first screen in
         ' Screen.AllScreens sets the target size.
-        If frmMain.exp_size_index = 1 Then
+        If frmMain.exp_size_index = 0 Then
             Dim screens() As Screen
 
             Dim bounds As Rectangle
@@ -122,14 +119,11 @@ Public Class ImageFile
         ' Generate DateTaken metadata
         If frmMain.use_system_date = True Then
 
-            New_date_as_String = Now.ToString
-
             object_enc = System.Text.Encoding.UTF8
 
-            ' Rearranges Now.ToString into yyyy:MM:dd HH:mm:ss by character position. This only
-            ' comes out right when the culture formats dates as dd/MM/yyyy followed by a 24-hour
-            ' HH:mm:ss time.
-            Old_Date_as_String = Mid(New_date_as_String, 7, 4) + ":" + Mid(New_date_as_String, 4, 2) + ":" + Left(New_date_as_String, 2) + " " + Right(New_date_as_String, 8)
+            ' The EXIF date form, written with the invariant culture so that no culture's
+            ' separators or calendar change it.
+            Old_Date_as_String = Now.ToString("yyyy:MM:dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture)
 
             property36867 = Nothing
 
@@ -188,11 +182,16 @@ Public Class ImageFile
 
                 ' Written to the original rather than the output, so the copy loop below carries
                 ' the new dates along with the rest of the metadata.
-                originalImage.SetPropertyItem(property36867)
+                ' A graphics library that can't write properties (Mono's) throws
+                ' NotSupportedException: the picture then goes on without the new dates.
+                Try
+                    originalImage.SetPropertyItem(property36867)
 
-                property36868.Value = object_enc.GetBytes(Old_Date_as_String) 'timestamp
+                    property36868.Value = object_enc.GetBytes(Old_Date_as_String) 'timestamp
 
-                originalImage.SetPropertyItem(property36868)
+                    originalImage.SetPropertyItem(property36868)
+                Catch ex As NotSupportedException
+                End Try
             End If
 
         End If
@@ -201,9 +200,13 @@ Public Class ImageFile
         ' The scaled bitmap starts with no metadata, so this copy must come after the date
         ' stamping.
         Dim PpropertyItemList = originalImage.PropertyItems
-        For Each propertyItem In PpropertyItemList
-            LetterBoxImage.SetPropertyItem(propertyItem)
-        Next
+        ' Where the graphics library can't write properties, the picture is saved without them.
+        Try
+            For Each propertyItem In PpropertyItemList
+                LetterBoxImage.SetPropertyItem(propertyItem)
+            Next
+        Catch ex As NotSupportedException
+        End Try
 
         If frmMain.use_prefix = True Then
             Dest_Prefix_number = frmMain.prefix_number
@@ -326,7 +329,7 @@ save_file:
 
         ' The stamp has whole-second resolution, so waiting just over a second gives each exported
         ' picture a distinct date taken.
-        If frmMain.use_system_date = True Then Sleep(1005)
+        If frmMain.use_system_date = True Then Threading.Thread.Sleep(1005)
 ' The duplicate path lands here, skipping the save and the wait but still releasing the source and
 ' resetting shared state.
 do_not_save:
