@@ -336,6 +336,7 @@ Public Class Form5
         ' frmMain.dest_size and frmMain.list_size.
         frmMain.exp_width = exp_width
         frmMain.exp_height = exp_height
+        frmMain.exp_size_index = exp_size_index
         frmMain.unit_size = unit_size
         frmMain.filterstring = filterstring
         frmMain.file_extensions = file_extensions

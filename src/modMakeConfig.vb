@@ -105,7 +105,7 @@ Module modMakeConfig
 
         ''''''''''''''''Momento DPF''''''''''
         devices(3).name = "Momento DPF"
-        devices(3).exp_size = 8
+        devices(3).exp_size = 9
         devices(3).width = 800
         devices(3).height = 480
         devices(3).use_borders = False ' use_borders
@@ -123,7 +123,7 @@ Module modMakeConfig
 
         ''''''''''''''''Nokia 6230'''''''''''''
         devices(4).name = "Nokia 6230"
-        devices(4).exp_size = 10
+        devices(4).exp_size = 22
         devices(4).width = 267
         devices(4).height = 200
         devices(4).use_borders = False ' use_borders
@@ -142,7 +142,7 @@ Module modMakeConfig
 
         ''''''''''''''''iPhone 4''''''''''
         devices(5).name = "iPhone 4"
-        devices(5).exp_size = 12
+        devices(5).exp_size = 22
         devices(5).width = 960
         devices(5).height = 640
         devices(5).use_borders = False ' use_borders
@@ -179,7 +179,7 @@ Module modMakeConfig
 
         ''''''''''''''''Blackberry Pearl''''''''''
         devices(7).name = "Blackberry Pearl"
-        devices(7).exp_size = 12
+        devices(7).exp_size = 22
         devices(7).width = 240
         devices(7).height = 260
         devices(7).use_borders = False ' use_borders
@@ -198,7 +198,7 @@ Module modMakeConfig
 
         ''''''''''''''''Backup''''''''''
         devices(8).name = "Backup"
-        devices(8).exp_size = 11
+        devices(8).exp_size = 21
         devices(8).width = 0
         devices(8).height = 0
         devices(8).use_borders = False ' use_borders

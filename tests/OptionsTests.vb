@@ -41,7 +41,11 @@ Public Class OptionsTests
         Try
             Handling(Of Form5)(Sub() main.mnuSetDest.PerformClick(),
                 Sub(f5)
-                    f5.cbxDevice.SelectedIndex = 2
+                    ' Each built-in device's size choice fits its own size, so leaving it asks nothing.
+                    f5.cbxDevice.SelectedIndex = 8
+                    Assert.Equal("Use original size", f5.cbxSize.Text)
+                    Assert.Equal(0D, f5.nudWidth.Value)
+                    Assert.Empty(Answering(Sub() f5.cbxDevice.SelectedIndex = 2, "No"))
                     Assert.Equal(720D, f5.nudWidth.Value)
                     Assert.Equal(540D, f5.nudHeight.Value)
                     Assert.Equal({0, 1}, f5.CheckedListBox1.CheckedIndices.Cast(Of Integer)())
