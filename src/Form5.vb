@@ -1256,12 +1256,15 @@ Public Class Form5
             ConfigOpt.SetOption("no_devices", no_devices)
             Dim newindex As Integer = cbxDevice.SelectedIndex
             ' current_device is taken from the configuration, the device last confirmed with OK,
-            ' not the one shown in the combo.
+            ' not the one shown in the combo. Deleting it makes Default current; a later one moves up.
             current_device = Integer.Parse(ConfigOpt.GetOption("current_device"))
             If current_device = station Then
-                ConfigOpt.SetOption("current_device", 0)
+                current_device = 0
                 ConfigOpt.SetOption("current_devicename", devices(0).name)
+            ElseIf current_device > station Then
+                current_device -= 1
             End If
+            ConfigOpt.SetOption("current_device", current_device)
             ' The remaining strings are written back to device0 to device(n-1), closing the gap.
             ' The old last key is left in the configuration but falls outside no_devices.
             For counter As Integer = 0 To no_devices - 1
@@ -1271,7 +1274,8 @@ Public Class Form5
             ' This reloads so the devices array and combo entries match the shifted numbering
             ' before re-selecting a device.
             load_all_devices()
-            frmDevice_devicename(devices(current_device).name)
+            load_device(current_device)
+            cbxDevice.SelectedIndex = current_device
         Else
             Return
         End If

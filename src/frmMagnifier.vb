@@ -105,8 +105,8 @@ Public Class frmMagnifier
 
         GC.Collect()
 
-        ' Only the last three characters are lowercased and matched, so the test ignores case.
-        format = LCase(Microsoft.VisualBasic.Right(filename, 3))
+        ' The text after the last dot is lowercased and matched, so the test ignores case.
+        format = LCase(filename.Substring(filename.LastIndexOf(".") + 1))
 
         Select Case format
 

@@ -33,6 +33,19 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub AMissingListOnTheCommandLineIsReportedAndTheWindowOpens()
+        Dim gone As String = IO.Path.Combine(NewFolder("pics"), "gone.dpf")
+        Dim main As frmMain = Nothing
+        Assert.Equal({"File trouble"}, Answering(Sub() main = StartMain(gone), "OK"))
+        Try
+            Assert.True(main.Visible)
+            Assert.Equal(0, main.ListView1.Items.Count)
+        Finally
+            CloseMain(main)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ImportFilesAndFolderThroughTheirDialogs()
         Dim pics As String = NewFolder("pics")
         Dim a As String = MakePicture(pics, "a.jpg", 40, 30)

@@ -65,25 +65,47 @@ Public Class OptionsTests
     <Fact>
     Public Sub NewAddsADeviceRefusingAnEmptyNameAndDeleteRemovesIt()
         Dim main As frmMain = StartMain()
+        Dim before As List(Of String) = StoredDevices()
+        Dim add_device = Sub(f5 As Form5, name As String) Handling(Of Form13)(Sub() f5.btnNew.PerformClick(),
+                Sub(d)
+                    Assert.Equal({"New Device"}, Answering(Sub() d.btnOK.PerformClick(), "OK"))
+                    Assert.True(d.Visible, "Form13 closed")
+                    d.txtName.Text = name
+                    d.btnOK.PerformClick()
+                End Sub)
         Try
             Handling(Of Form5)(Sub() main.mnuSetDest.PerformClick(),
                 Sub(f5)
-                    Handling(Of Form13)(Sub() f5.btnNew.PerformClick(),
-                        Sub(d)
-                            Assert.Equal({"New Device"}, Answering(Sub() d.btnOK.PerformClick(), "OK"))
-                            Assert.True(d.Visible, "Form13 closed")
-                            d.txtName.Text = "My Frame"
-                            d.btnOK.PerformClick()
-                        End Sub)
+                    ' A new device takes the settings shown, here Philips DPF's.
+                    f5.cbxDevice.SelectedIndex = 2
+                    add_device(f5, "My Frame")
                     Assert.Equal("10", ConfigOpt.GetOption("no_devices"))
-                    Assert.StartsWith("My Frame%3%800%600%", ConfigOpt.GetOption("device9"))
+                    Assert.Equal(before(2).Replace("Philips DPF%", "My Frame%"), ConfigOpt.GetOption("device9"))
                     Assert.Equal("My Frame", f5.cbxDevice.Text)
                     Assert.True(f5.btnDelete.Enabled, "Delete disabled")
                     Assert.Equal({"Device Deletion"}, Answering(Sub() f5.btnDelete.PerformClick(), "Yes"))
-                    Assert.Equal("9", ConfigOpt.GetOption("no_devices"))
-                    Assert.Equal(9, f5.cbxDevice.Items.Count)
+                    Assert.Equal(before, StoredDevices())
+                    Assert.Equal("Default", f5.cbxDevice.Text)
+                    Assert.Equal(800D, f5.nudWidth.Value)
+                    Assert.False(f5.btnDelete.Enabled, "Delete enabled")
+                    add_device(f5, "Other")
+                    add_device(f5, "My Frame")
+                    f5.btnOK.PerformClick()
+                End Sub)
+            ' Deleting a device before the current one keeps it current; deleting that makes Default current.
+            Handling(Of Form5)(Sub() main.mnuSetDest.PerformClick(),
+                Sub(f5)
+                    Assert.Equal("My Frame", f5.cbxDevice.Text)
+                    f5.cbxDevice.SelectedIndex = 9
+                    Answering(Sub() f5.btnDelete.PerformClick(), "Yes")
+                    Assert.Equal("My Frame", f5.cbxDevice.Text)
+                    Assert.Equal("9", ConfigOpt.GetOption("current_device"))
+                    Answering(Sub() f5.btnDelete.PerformClick(), "Yes")
+                    Assert.Equal(before, StoredDevices())
+                    Assert.Equal("Default", f5.cbxDevice.Text)
                     f5.btnCancel.PerformClick()
                 End Sub)
+            Assert.Equal("0", ConfigOpt.GetOption("current_device"))
         Finally
             CloseMain(main)
         End Try

@@ -121,7 +121,7 @@ Public Class PreviewTests
         Dim folder As String = NewFolder("pics")
         Dim a As String = MakePicture(folder, "a.jpg", 40, 30)
         Dim b As String = MakePicture(folder, "b.jpg", 40, 30)
-        Dim c As String = MakePicture(folder, "c.jpg", 60, 30)
+        Dim c As String = MakePicture(folder, "c.jpeg", 60, 30)
         Dim main As frmMain = StartMain(a, b, c)
         Try
             main.mnuShow_magnifier.PerformClick()
@@ -133,7 +133,7 @@ Public Class PreviewTests
             CallPrivate(main, "ListView1_Click", main.ListView1, EventArgs.Empty)
             Assert.Equal(b, frm2.Text)
 
-            CallPrivate(main, "ListView1_KeyDown", main.ListView1, New KeyEventArgs(Keys.Down))
+            Assert.Empty(Answering(Sub() CallPrivate(main, "ListView1_KeyDown", main.ListView1, New KeyEventArgs(Keys.Down)), "OK"))
             Assert.Equal(c, frm2.Text)
             Assert.Equal(New Size(60, 30), frm2.PictureBox1.Image.Size)
 
