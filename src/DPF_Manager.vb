@@ -103,6 +103,7 @@ Public Class ImageFile
         grPhoto.PixelOffsetMode = Drawing2D.PixelOffsetMode.HighQuality
 
         grPhoto.DrawImage(originalImage, recRect, 0, 0, width, height, GraphicsUnit.Pixel)
+        grPhoto.Dispose()
 
 
         ' Without borders the output keeps the scaled size rather than the target size.
@@ -110,7 +111,10 @@ Public Class ImageFile
             grPhoto = Graphics.FromImage(LetterBoxImage)
             grPhoto.Clear(Color.Black)
             grPhoto.DrawImage(resizedImage, Xoffset, Yoffset)
+            grPhoto.Dispose()
+            resizedImage.Dispose()
         Else
+            LetterBoxImage.Dispose()
             LetterBoxImage = resizedImage
 
         End If
@@ -142,7 +146,7 @@ Public Class ImageFile
                     Dim fs1 As New System.IO.FileStream(Application.StartupPath & IO.Path.DirectorySeparatorChar & "dummy_image.jpg", IO.FileMode.OpenOrCreate, IO.FileAccess.Read)
                     Dim strw As Integer = fs1.Length
                     Dim bt(strw) As Byte
-                    Dim Img As Image
+                    Dim Img As Image = Nothing
 
                     Try
 
@@ -154,7 +158,6 @@ Public Class ImageFile
                         Img = Image.FromStream(n)
                         property36867 = Img.GetPropertyItem(36867)
                         property36868 = Img.GetPropertyItem(36868)
-                        fs1.Close()
 
                     Catch ex2 As Exception
 
@@ -171,6 +174,10 @@ Public Class ImageFile
                             frmMain.use_system_date = False
                         End If
 
+                    Finally
+                        ' The fallback file and picture are released whether or not the tags came.
+                        fs1.Close()
+                        If Img IsNot Nothing Then Img.Dispose()
                     End Try
 
                 End If
@@ -336,6 +343,7 @@ do_not_save:
 
         ' Image.FromFile keeps the source file locked until it is disposed.
         originalImage.Dispose()
+        LetterBoxImage.Dispose()
 
         image_file_list.Clear()
         filenamelist.Clear()

@@ -66,9 +66,10 @@ Public Class Form5
     Shared loaded As Boolean = False
     shared deviceStrings As New Collection
     ''' <summary>
-    ''' Indices 0 to 21; load_all_devices fills one slot per stored device.
+    ''' Indices 0 to 24, one for each of the 25 devices btnNew allows; load_all_devices fills one
+    ''' slot per stored device.
     ''' </summary>
-    Public devices(21) As device_props
+    Public devices(24) As device_props
     Shared current_device As Integer
     Private WithEvents frmEdit As frmEditFileList
     Private WithEvents frmDevice As Form13
@@ -234,7 +235,7 @@ Public Class Form5
                 exp_height = 480
                 unit_size = 100
             Case 6
-                exp_width = 1360
+                exp_width = 1366
                 exp_height = 768
                 unit_size = 220
             Case 7
@@ -333,7 +334,7 @@ Public Class Form5
         'transfers information to main form
         Dim k As Integer
         ' These values are copied into frmMain before recalc_size, because recalc_size reads
-        ' frmMain.dest_size and frmMain.list_size.
+        ' frmMain.dest_size.
         frmMain.exp_width = exp_width
         frmMain.exp_height = exp_height
         frmMain.exp_size_index = exp_size_index
@@ -481,8 +482,8 @@ Public Class Form5
             Next
             'trim trailing 
             filterstring = "*." & Microsoft.VisualBasic.Left(filterstring, filterstring.Length - 3)
-            ' When "*.*" appears after another type, the selection collapses to Anything.
-            If filterstring.LastIndexOf("*.*") > 0 Or file_extensions = "*.*" Then
+            ' When "*.*" appears, alone or after another type, the selection collapses to Anything.
+            If filterstring.LastIndexOf("*.*") >= 0 Or file_extensions = "*.*" Then
                 filterstring = "Anything|*.*"
                 file_extensions = "*.*"
             Else
@@ -545,6 +546,16 @@ Public Class Form5
                 Dest_Size = 1048576
             Case 8
                 Dest_Size = 2097152
+            Case 9
+                Dest_Size = 4194304
+            Case 10
+                Dest_Size = 8388608
+            Case 11
+                Dest_Size = 16777216
+            Case 12
+                Dest_Size = 33554432
+            Case 13
+                Dest_Size = 67108864
         End Select
     End Sub
     Private Sub chkPrefix_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkPrefix.CheckedChanged
@@ -782,7 +793,7 @@ Public Class Form5
             unit_size_change = False
         End If
         message = "("
-        If frmMain.list_size > (1024) Then
+        If total_size > (1024) Then
             ' Worked example: 5000 gives Int(5000/1024) = 4, so the label shows "4Mb". Fractions
             ' are dropped, not rounded.
             message = message & (Int(10 * Int(total_size / 1024) / 10)).ToString & "Mb"
@@ -1205,8 +1216,14 @@ Public Class Form5
         ' Worked example: "D:\Photos" gives "D:\". DriveInfo.TotalSize is the drive's full
         ' capacity.
         drive = Microsoft.VisualBasic.Left(TextBox1.Text, 3)
-        di = New System.IO.DriveInfo(drive)
-        bytes = di.TotalSize
+        ' A network share ("\\server\share") has no drive letter, and DriveInfo refuses it: no
+        ' size is shown then.
+        Try
+            di = New System.IO.DriveInfo(drive)
+            bytes = di.TotalSize
+        Catch ex As ArgumentException
+            Return ""
+        End Try
         Try
             ' Worked example: 500107862016 bytes gives floor(log1024) = 3, shown as 465.76 GB. For
             ' 0 bytes the log is minus infinity, indexing Suffix throws, and the raw byte count is
@@ -1229,14 +1246,15 @@ Public Class Form5
     End Sub
     Private Sub txtPrefix_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPrefix.TextChanged
         ' The last character is treated as the "_" suffix and dropped, and the rest is parsed as
-        ' digits. "000000_" maps to 1 and "000101_" to 100. Non-digit text makes Int32.Parse
-        ' throw, and a value above 999000 is rejected by nudPrefix.
+        ' digits. "000000_" maps to 1 and "000101_" to 100. Empty or non-digit text leaves the
+        ' number as it is, and a value above 999000 is rejected by nudPrefix.
+        Dim typed As Integer
         If txtPrefix.Text = "000000_" Then
             nudPrefix.Value = 1
         ElseIf txtPrefix.Text = "000101_" Then
             nudPrefix.Value = Int32.Parse((Microsoft.VisualBasic.Left(txtPrefix.Text, txtPrefix.Text.Length - 1)) - 1)
-        Else
-            nudPrefix.Value = Int32.Parse((Microsoft.VisualBasic.Left(txtPrefix.Text, txtPrefix.Text.Length - 1)))
+        ElseIf Int32.TryParse(Microsoft.VisualBasic.Left(txtPrefix.Text, Math.Max(txtPrefix.Text.Length - 1, 0)), Globalization.NumberStyles.None, Nothing, typed) Then
+            nudPrefix.Value = typed
         End If
 
     End Sub

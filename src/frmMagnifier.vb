@@ -99,6 +99,8 @@ Public Class frmMagnifier
             End If
         End If
 
+        ' The previous picture is released, so its file is no longer held.
+        If Me.PictureBox1.Image IsNot Nothing Then Me.PictureBox1.Image.Dispose()
         Me.PictureBox1.Image = Nothing
 
         lblGIF.Visible = False
@@ -165,16 +167,22 @@ Public Class frmMagnifier
                 Dim stream_in As IO.Stream
                 y0 = Me.Size.Height
                 Try
-                    ' The file is opened first so that a missing file gives a message instead of
-                    ' an error from the image loader.
-                    stream_in = System.IO.File.OpenRead(filename)
+                    ' The file is read first so that a missing file gives a message instead of
+                    ' an error from the image loader. The picture keeps this copy in memory for its
+                    ' whole life, as an image read from a stream needs, and the file is not held.
+                    stream_in = New IO.MemoryStream(System.IO.File.ReadAllBytes(filename))
                 Catch e As Exception
                     Dim test_file As String = filename.Substring(filename.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
                     MessageBox.Show("The file " & test_file & " is missing")
                     Exit Sub
                 End Try
-                my_image = Image.FromStream(stream_in)
-                stream_in.Close()
+                ' A file that can't be read as a picture is only reported.
+                Try
+                    my_image = Image.FromStream(stream_in)
+                Catch e As ArgumentException
+                    MessageBox.Show("The file " & IO.Path.GetFileName(filename) & " can't be shown")
+                    Exit Sub
+                End Try
                 ' Width follows height at the image's ratio. Integer assignment rounds, so a 400
                 ' px window with an 800x600 image gives 400*800/600 = 533.33, stored as 533.
                 x0 = y0 * my_image.Width / my_image.Height
@@ -250,11 +258,20 @@ Public Class frmMagnifier
 
         Dim caption As String = Text
 
+        ' Clearing this lets the next ResizeBegin save a fresh starting size, on every way out.
+        Size_Checked = False
+
         ' The designer caption means no file has been shown yet. After show_file the caption holds
         ' the full path, which is reopened below.
         If caption = "Magnifier" Then
             Exit Sub
         End If
+        ' Only a picture has a shape to keep; a media or other file leaves the window as it is.
+        Select Case format
+            Case "jpg", "jpeg", "bmp", "gif", "tif", "ico", "wmf"
+            Case Else
+                Exit Sub
+        End Select
 
         Dim box_ht, old_width, new_width, new_height As Integer
         Dim myimage As Image
@@ -267,13 +284,12 @@ Public Class frmMagnifier
         new_height = Me.Size.Height
         x_size = My.Computer.Screen.WorkingArea.Width
         y_size = My.Computer.Screen.WorkingArea.Height
+        ' Read as show_file reads it; only a file that is gone is reported as missing.
         Try
-            Dim stream_in As IO.Stream = System.IO.File.OpenRead(caption)
-            myimage = Image.FromStream(stream_in)
-            stream_in.Close()
+            myimage = Image.FromStream(New IO.MemoryStream(System.IO.File.ReadAllBytes(caption)))
         Catch e2 As Exception
             Dim test_file As String = caption.Substring(caption.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
-            MessageBox.Show("The file " & test_file & " is missing")
+            If Not IO.File.Exists(caption) Then MessageBox.Show("The file " & test_file & " is missing")
             Exit Sub
 
         End Try
@@ -283,9 +299,6 @@ Public Class frmMagnifier
 
         Dim ht_changed As Boolean
         Dim wd_changed As Boolean
-
-        ' Clearing this lets the next ResizeBegin save a fresh starting size.
-        Size_Checked = False
 
         ' Comparing with the size saved at ResizeBegin shows which edge moved. If both moved, the
         ' width pass runs first and the height pass then works on its result.
@@ -297,27 +310,28 @@ Public Class frmMagnifier
         If wd_changed = True Then
             ' Height follows the dragged width. A 600 px width at 1.333 gives 450.
             Me.Size = New Size(Me.Size.Width, Me.Size.Width / aspect_ratio)
-            If myimage.Height + Me.Location.Y > y_size - 3 Then
+            ' Only a window that now runs past the working area is brought back inside it.
+            If Me.Size.Height + Me.Location.Y > y_size - 3 Then
                 new_width = x_size - Me.Location.X - 3
                 new_height = new_width / aspect_ratio
-                If new_height > y_size Then
+                If new_height + Me.Location.Y > y_size - 3 Then
                     new_height = y_size - Me.Location.Y - 3
                     new_width = new_height * aspect_ratio
                 End If
-            End If
-            ' Adjusts bounds if necessary
-            If Me.Size.Width > new_width Or _
-                 Me.Size.Height > new_height Then
-                Me.Size = New Size(new_width, new_height)
-            Else
-                Me.Size = New Size(Me.Size.Width, Me.Size.Width / aspect_ratio)
+                ' Adjusts bounds if necessary
+                If Me.Size.Width > new_width Or _
+                     Me.Size.Height > new_height Then
+                    Me.Size = New Size(new_width, new_height)
+                Else
+                    Me.Size = New Size(Me.Size.Width, Me.Size.Width / aspect_ratio)
+                End If
             End If
         End If
 
         If ht_changed = True Then
             ' Width follows the dragged height at the same ratio.
             Me.Size = New Size(Me.Size.Height * aspect_ratio, Me.Size.Height)
-            If myimage.Width + Me.Location.X > x_size - 3 Then
+            If Me.Size.Width + Me.Location.X > x_size - 3 Then
                 new_width = x_size - Me.Location.X - 3
                 new_height = new_width / aspect_ratio
                 If new_width > x_size Then
@@ -336,6 +350,7 @@ Public Class frmMagnifier
         ht_changed = False
         wd_changed = False
 
+        If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
         PictureBox1.Image = myimage
         System.Windows.Forms.Application.DoEvents()
 

@@ -108,7 +108,7 @@ Partial Public Class frmMain
         End If
 
         Try
-            Dim pt As Point = Me.PointToClient(New Point(e.X, e.Y))
+            Dim pt As Point = ListView1.PointToClient(New Point(e.X, e.Y))
             Dim DropTarget As ListViewItem = ListView1.GetItemAt(pt.X, pt.Y)
 
             'if nothing is selected
@@ -215,12 +215,12 @@ Partial Public Class frmMain
 
                 Possible_File = DroppedFiles(Idx)
                 ' With no "." in the path, LastIndexOf gives -1 and the whole lowercased path
-                ' comes back. The next test then treats it as a dropped folder, as with
-                ' C:\Photos\Trip.
+                ' comes back. A folder is told by its existence, since its path may hold a dot,
+                ' as with C:\Users\john.doe\Photos.
                 Possible_File_type = _
                 DroppedFiles(Idx).Substring(Possible_File.LastIndexOf(".") + 1).ToLower 'Possible file type
 
-                If Possible_File_type = Possible_File.ToLower Then
+                If IO.Directory.Exists(Possible_File) Then
                     dropped_folder(DroppedFiles(Idx))
                 ElseIf Possible_File_type = "dpf" Then
                     add_images_from_dpf(Possible_File)

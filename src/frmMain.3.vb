@@ -60,77 +60,80 @@ Partial Public Class frmMain
         End If
 
         ' Both loaders use file number 1, so it must be closed before another FileOpen on number
-        ' 1.
+        ' 1: Finally closes it even when a malformed line throws.
         FileOpen(1, filename, OpenMode.Input)
+        Try
 
-        ' The first line is "count,device number,rest". For example "12,3,Frame" gives cnt 12,
-        ' devnum 3 and s "Frame". A line with fewer than two commas gives Strings.Left a length of
-        ' -1, which throws.
-        s = LineInput(1)
+            ' The first line is "count,device number,rest". For example "12,3,Frame" gives cnt 12,
+            ' devnum 3 and s "Frame". A line with fewer than two commas gives Strings.Left a length of
+            ' -1, which throws.
+            s = LineInput(1)
 
-        cnt = Integer.Parse(Strings.Left(s, s.IndexOf(",")))
+            cnt = Integer.Parse(Strings.Left(s, s.IndexOf(",")))
 
-        s = s.Substring(s.IndexOf(",") + 1)
+            s = s.Substring(s.IndexOf(",") + 1)
 
-        devnum = Integer.Parse(Strings.Left(s, s.IndexOf(",")))
+            devnum = Integer.Parse(Strings.Left(s, s.IndexOf(",")))
 
-        s = s.Substring(s.IndexOf(",") + 1)
+            s = s.Substring(s.IndexOf(",") + 1)
 
-        If s <> Me.current_devicename Then
+            If s <> Me.current_devicename Then
 
-            ' A comma in what remains marks the older "width,height" form, e.g. "800,600". A
-            ' device name that contains a comma would therefore be read as the old format.
-            If s.IndexOf(",") > 0 Then
-                exp_width = Integer.Parse(Strings.Left(s, s.IndexOf(",")))
-                s = s.Substring(s.IndexOf(",") + 1)
+                ' A comma in what remains marks the older "width,height" form, e.g. "800,600". A
+                ' device name that contains a comma would therefore be read as the old format.
+                If s.IndexOf(",") > 0 Then
+                    exp_width = Integer.Parse(Strings.Left(s, s.IndexOf(",")))
+                    s = s.Substring(s.IndexOf(",") + 1)
 
-                exp_height = Integer.Parse(s)
-                MessageBox.Show("This file was saved with an old version of DPF Manager." & vbCrLf _
-                                & "The picture size was " & exp_width.ToString & " x " & exp_height.ToString & vbCrLf _
-                                & "Please use Destinations|Options to select an appropriate device.", "Old file version")
-                Call background("red")
+                    exp_height = Integer.Parse(s)
+                    MessageBox.Show("This file was saved with an old version of DPF Manager." & vbCrLf _
+                                    & "The picture size was " & exp_width.ToString & " x " & exp_height.ToString & vbCrLf _
+                                    & "Please use Destinations|Options to select an appropriate device.", "Old file version")
+                    Call background("red")
 
-            Else
-                Dim response As MsgBoxResult = MessageBox.Show("This file was saved with the " & s & " type device." & vbCrLf _
-                                & "The current device is " & Me.current_devicename & "." & vbCrLf _
-                                & "Do you wish to change the current device to " & s & "?", "Different device names detected", MessageBoxButtons.YesNo)
-                If response = Windows.Forms.DialogResult.Yes Then
-                    Call load_new_device(devnum, s)
+                Else
+                    Dim response As MsgBoxResult = MessageBox.Show("This file was saved with the " & s & " type device." & vbCrLf _
+                                    & "The current device is " & Me.current_devicename & "." & vbCrLf _
+                                    & "Do you wish to change the current device to " & s & "?", "Different device names detected", MessageBoxButtons.YesNo)
+                    If response = Windows.Forms.DialogResult.Yes Then
+                        Call load_new_device(devnum, s)
+                    End If
                 End If
             End If
-        End If
-        btnOpen.Enabled = False
-        ProgressBar1.Maximum = (cnt + 1)
-        Me.missing_file_count = 0
-        Me.unsupported_file_count = 0
+            btnOpen.Enabled = False
+            ProgressBar1.Maximum = (cnt + 1)
+            Me.missing_file_count = 0
+            Me.unsupported_file_count = 0
 
-        Do While EOF(1) <> True
-            picfolder = LineInput(1)
+            Do While EOF(1) <> True
+                picfolder = LineInput(1)
 
-            ' A star marks a bookmark. Only the last character is dropped, so the star must end
-            ' the line: "C:\pics\a.jpg*" becomes "C:\pics\a.jpg". The bookmark is kept even if the
-            ' file turns out to be missing.
-            If picfolder.Contains("*") Then
-                picfolder = Strings.Left(picfolder, picfolder.Length - 1)
-                bookmarks.Add(picfolder)
-            End If
+                ' A star marks a bookmark. Only the last character is dropped, so the star must end
+                ' the line: "C:\pics\a.jpg*" becomes "C:\pics\a.jpg". The bookmark is kept even if the
+                ' file turns out to be missing.
+                If picfolder.Contains("*") Then
+                    picfolder = Strings.Left(picfolder, picfolder.Length - 1)
+                    bookmarks.Add(picfolder)
+                End If
 
-            ' Missing files are only counted and never added. unsupported_file_count is not raised
-            ' in this loop.
-            If File.Exists(picfolder) Then
-                ti = New TagItem(picfolder)
+                ' Missing files are only counted and never added. unsupported_file_count is not raised
+                ' in this loop.
+                If File.Exists(picfolder) Then
+                    ti = New TagItem(picfolder)
 
-                add_file(picfolder)
+                    add_file(picfolder)
 
-                file_found = True
+                    file_found = True
 
-            Else
-                Me.missing_file_count += 1
-            End If
-            If changing_thumbnails = False Then Me.lblCount.Text = ListView1.Items.Count
-        Loop
+                Else
+                    Me.missing_file_count += 1
+                End If
+                If changing_thumbnails = False Then Me.lblCount.Text = ListView1.Items.Count
+            Loop
 
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
 
 
         ' The title shows only the part after the last backslash.
@@ -224,66 +227,69 @@ Partial Public Class frmMain
 
 
         FileOpen(1, filename, OpenMode.Input)
+        Try
 
-        s = LineInput(1)
+            s = LineInput(1)
 
-        cnt = Integer.Parse(Strings.Left(s, s.IndexOf(",")))
+            cnt = Integer.Parse(Strings.Left(s, s.IndexOf(",")))
 
-        s = s.Substring(s.IndexOf(",") + 1)
+            s = s.Substring(s.IndexOf(",") + 1)
 
-        devnum = Integer.Parse(Strings.Left(s, s.IndexOf(",")))
+            devnum = Integer.Parse(Strings.Left(s, s.IndexOf(",")))
 
-        s = s.Substring(s.IndexOf(",") + 1)
+            s = s.Substring(s.IndexOf(",") + 1)
 
-        If s <> Me.current_devicename Then
+            If s <> Me.current_devicename Then
 
-            If s.IndexOf(",") > 0 Then
+                If s.IndexOf(",") > 0 Then
 
-                exp_width = Integer.Parse(Strings.Left(s, s.IndexOf(",")))
-                s = s.Substring(s.IndexOf(",") + 1)
+                    exp_width = Integer.Parse(Strings.Left(s, s.IndexOf(",")))
+                    s = s.Substring(s.IndexOf(",") + 1)
 
-                exp_height = Integer.Parse(s)
-                MessageBox.Show("This file was saved with an old version of DPF Manager." & vbCrLf _
-                                & "The picture size was " & exp_width.ToString & " x " & exp_height.ToString & vbCrLf _
-                                & "Please use Destinations|Options to select an appropriate device.", "Old file version")
-                Call background("red")
+                    exp_height = Integer.Parse(s)
+                    MessageBox.Show("This file was saved with an old version of DPF Manager." & vbCrLf _
+                                    & "The picture size was " & exp_width.ToString & " x " & exp_height.ToString & vbCrLf _
+                                    & "Please use Destinations|Options to select an appropriate device.", "Old file version")
+                    Call background("red")
 
-            Else
-                Dim response As MsgBoxResult = MessageBox.Show("This file was saved with the " & s & " type device." & vbCrLf _
-                                & "The current device is " & Me.current_devicename & "." & vbCrLf _
-                                & "Do you wish to change the current device to " & s & "?", "Different device names detected", MessageBoxButtons.YesNo)
-                If response = Windows.Forms.DialogResult.Yes Then
-                    Call load_new_device(devnum, s)
+                Else
+                    Dim response As MsgBoxResult = MessageBox.Show("This file was saved with the " & s & " type device." & vbCrLf _
+                                    & "The current device is " & Me.current_devicename & "." & vbCrLf _
+                                    & "Do you wish to change the current device to " & s & "?", "Different device names detected", MessageBoxButtons.YesNo)
+                    If response = Windows.Forms.DialogResult.Yes Then
+                        Call load_new_device(devnum, s)
+                    End If
                 End If
             End If
-        End If
 
-        ProgressBar1.Maximum = (cnt + 1)
-        Me.missing_file_count = 0
-        Me.unsupported_file_count = 0
+            ProgressBar1.Maximum = (cnt + 1)
+            Me.missing_file_count = 0
+            Me.unsupported_file_count = 0
 
-        Do While EOF(1) <> True
-            picfolder = LineInput(1)
+            Do While EOF(1) <> True
+                picfolder = LineInput(1)
 
-            If picfolder.Contains("*") Then
-                picfolder = Strings.Left(picfolder, picfolder.Length - 1)
-                bookmarks.Add(picfolder)
-            End If
+                If picfolder.Contains("*") Then
+                    picfolder = Strings.Left(picfolder, picfolder.Length - 1)
+                    bookmarks.Add(picfolder)
+                End If
 
-            If File.Exists(picfolder) Then
-                ti = New TagItem(picfolder)
+                If File.Exists(picfolder) Then
+                    ti = New TagItem(picfolder)
 
-                add_file(picfolder)
+                    add_file(picfolder)
 
-                file_found = True
+                    file_found = True
 
-            Else
-                Me.missing_file_count += 1
-            End If
-            If changing_thumbnails = False Then Me.lblCount.Text = ListView1.Items.Count
-        Loop
+                Else
+                    Me.missing_file_count += 1
+                End If
+                If changing_thumbnails = False Then Me.lblCount.Text = ListView1.Items.Count
+            Loop
 
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
 
         If missing_file_count > 0 And unsupported_file_count = 0 Then
             Dim response As MsgBoxResult = MessageBox.Show("There are " & Me.missing_file_count.ToString & " missing files, do you want to launch the DPF File Fixer?", "Problems with items in DPF file", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
@@ -682,10 +688,15 @@ Partial Public Class frmMain
         myGraphic.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
         myGraphic.PixelOffsetMode = Drawing2D.PixelOffsetMode.HighQuality
         myGraphic.DrawImage(ImageMain, rProjected, 0, 0, originalWidth, originalHeight, GraphicsUnit.Pixel)
+        ' The source is released here, so the picture file is no longer locked.
+        myGraphic.Dispose()
+        ImageMain.Dispose()
         myGraphic = Graphics.FromImage(bmpNew)
         ' Margins outside the scaled picture stay transparent.
         myGraphic.Clear(Color.Transparent)
         myGraphic.DrawImage(bmpCopy, bmpXOffset, bmpYOffset)
+        myGraphic.Dispose()
+        bmpCopy.Dispose()
         Return bmpNew
     End Function
 

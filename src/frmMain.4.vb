@@ -109,7 +109,7 @@ Partial Public Class frmMain
         ' Marking every key handled stops the ListView's own navigation, so all movement comes
         ' from the code below.
         e.Handled = True
-        If e.KeyCode = Keys.Home And e.Shift = False Then
+        If e.KeyCode = Keys.Home And e.Shift = False And Me.ListView1.Items.Count > 0 Then
             ' home key with out shift - move to first image
             Me.ListView1.BeginUpdate()
 
@@ -130,7 +130,7 @@ Partial Public Class frmMain
 
 
         End If
-        If e.KeyCode = Keys.End And e.Shift = False Then
+        If e.KeyCode = Keys.End And e.Shift = False And Me.ListView1.Items.Count > 0 Then
 
             ' end key - move to last item selected
             Me.ListView1.BeginUpdate()
@@ -291,7 +291,7 @@ Partial Public Class frmMain
             file_name = filename.Substring(1 + filename.LastIndexOf(IO.Path.DirectorySeparatorChar)).ToLower
 
             ' this catches those files that begin with an underscore, as makes DPF Manager act funny!
-            If Microsoft.VisualBasic.Left(file_name, 2) = "._" Or file_type = "db" Or file_type = "lnk" Or file_type = "ini" Or file_type = "ds_store" Or file_type = "_.Trashes" Then
+            If Microsoft.VisualBasic.Left(file_name, 2) = "._" Or file_type = "db" Or file_type = "lnk" Or file_type = "ini" Or file_type = "ds_store" Or file_type = "trashes" Then
                 Exit Sub
 
             End If
@@ -580,6 +580,7 @@ Partial Public Class frmMain
                     graphicsObject.PixelOffsetMode = Drawing2D.PixelOffsetMode.HighQuality
 
                     graphicsObject.DrawImage(Image, destinationRectangle, 0, 0, Image.Width, Image.Height, GraphicsUnit.Pixel)
+                    graphicsObject.Dispose()
 
 
                     ' Always saved as JPEG, including bmp and tif sources, under the name from
@@ -589,6 +590,8 @@ Partial Public Class frmMain
 
 
                     ListView1.BeginUpdate()
+                    ' add_file sets ti to the new file's item, so the replaced one is kept for its size.
+                    Dim replaced As TagItem = ti
                     add_file(ti.FolderName & ti.FileName)
                     ListView1.Items.Remove(item)
                     item = ListView1.Items(ListView1.Items.Count - 1)
@@ -608,7 +611,7 @@ Partial Public Class frmMain
                     If unit_size > 0 Then
                         list_size -= unit_size
                     Else
-                        list_size -= ti.FileSize
+                        list_size -= replaced.FileSize
                     End If
                     update_size()
                     Cursor = Cursors.Default

@@ -46,7 +46,7 @@ Partial Public Class frmMain
         'if more than empty folder and delete files or delete subfolder set then need to delete
         Dim proceed As Boolean = False
         foldernamelist = New Collection
-        If Directory.GetFiles(strFolderName) Is Nothing And Directory.GetFiles(strFolderName) Is Nothing Then
+        If Directory.GetFiles(strFolderName).Length = 0 And Directory.GetDirectories(strFolderName).Length = 0 Then
         Else
             If delete_subfolder = True Then
                 'see if folders need to be deleted
@@ -63,6 +63,8 @@ Partial Public Class frmMain
                 If foldernamelist.Count > 0 Then
                     ' The list is widened level by level. Each pass looks for the children of
                     ' every collected folder, and the Do repeats while a pass leaves proceed True.
+                    ' proceed is decided afresh for each child, so a folder a listed file still
+                    ' targets is never added on a sibling's account.
                     Do
                         Dim i As Integer
                         proceed = False
@@ -79,9 +81,7 @@ Partial Public Class frmMain
                                         proceed = False
                                         Exit For
                                     End If
-                                    If check_clashes(subfolder2) = False Then
-                                        proceed = True
-                                    End If
+                                    proceed = Not check_clashes(subfolder2)
                                 Next
                                 If proceed = True Then
                                     foldernamelist.Add(subfolder2)
@@ -149,8 +149,9 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Returns True if any listed file is bound for this folder. As a side effect it leaves the
-    ''' shared field ti on the last item it examined.
+    ''' Returns True if any listed file lies in this folder or in a folder below it, which deleting
+    ''' it would remove too. As a side effect it leaves the shared field ti on the last item it
+    ''' examined.
     ''' </summary>
     Function check_clashes(ByVal foldername As String) As Boolean
         'determine if there are files in listbox that are moving there
@@ -162,8 +163,8 @@ Partial Public Class frmMain
             lvi = ListView1.Items(i)
             ti = CType(lvi.Tag, TagItem)
             ' ti.FolderName carries a trailing backslash and GetDirectories paths do not. For
-            ' example, "C:\Dest\B1" is compared as "C:\Dest\B1\".
-            If foldername & IO.Path.DirectorySeparatorChar = ti.FolderName Then
+            ' example, "C:\Dest\B1" is compared as "C:\Dest\B1\", which "C:\Dest\B1\x\" starts with too.
+            If ti.FolderName.StartsWith(foldername & IO.Path.DirectorySeparatorChar, StringComparison.Ordinal) Then
                 Return True
             End If
         Next
@@ -261,6 +262,7 @@ Partial Public Class frmMain
         Else
             frmBkMks = New frmBookmarks
             frmBkMks.Show()
+            bookmarks_visible = True
         End If
         ConfigOpt.SetOption("do_not_show", "False")
         ListView1.Focus()
@@ -335,8 +337,8 @@ Partial Public Class frmMain
             Options_string = Options_string.Substring(Options_string.IndexOf("%") + 1)
             frmOptions.devices(index).unit_size = Integer.Parse(Strings.Left(Options_string, Options_string.IndexOf("%")))
         Next index
-        ' After the loop, index equals no_of_devices.
-        If device_id <= index Then
+        ' After the loop, index equals no_of_devices, one past the last device parsed.
+        If device_id < index Then
             ' On a name mismatch the sub exits before any setting is written, so the options and
             ' the shared fields stay on the previous device.
             If Not frmOptions.devices(device_id).name = devicename Then

@@ -76,7 +76,7 @@ Partial Public Class frmMain
                       ((strt.Substring(strt.LastIndexOf(".") + 1)).ToLower <> "lnk") And _
                       ((strt.Substring(strt.LastIndexOf(".") + 1)).ToLower <> "ini") And _
                       ((strt.Substring(strt.LastIndexOf(".") + 1)).ToLower <> "ds_store") And _
-                      ((strt.Substring(strt.LastIndexOf(".") + 1)).ToLower <> "_.Trashes") And _
+                      ((strt.Substring(strt.LastIndexOf(".") + 1)).ToLower <> "trashes") And _
                       sub_clash = False
             If clash = True Then
                 dir_count = True
@@ -89,7 +89,8 @@ Partial Public Class frmMain
             dir_count = True
         Next
         intCount = 0
-        dest_folder = strFolderName & IO.Path.DirectorySeparatorChar
+        ' A drive root already ends with its separator.
+        dest_folder = strFolderName.TrimEnd(IO.Path.DirectorySeparatorChar) & IO.Path.DirectorySeparatorChar
         foldernamelist = New Collection
         clashlist = New Collection
 
@@ -138,9 +139,9 @@ Partial Public Class frmMain
                 ti = CType(lvi.Tag, TagItem)
                 clash = False
                 For r = 1 To foldernamelist.Count
-                    ' Listed folder names end in a backslash, so one is appended before the exact
-                    ' string comparison.
-                    If foldernamelist(r) & IO.Path.DirectorySeparatorChar = ti.FolderName Then
+                    ' Listed folder names end in a separator, so one is appended before the exact
+                    ' string comparison; a drive root has it already.
+                    If CStr(foldernamelist(r)).TrimEnd(IO.Path.DirectorySeparatorChar) & IO.Path.DirectorySeparatorChar = ti.FolderName Then
                         clash = True
                         ' Only a clash with the destination folder itself sets do_not_delete, not
                         ' a clash with one of its subfolders.
@@ -183,8 +184,9 @@ Partial Public Class frmMain
             Me.Cursor = Cursors.Arrow
             Exit Sub
         End If
-        ' Clearing needs both real content in the destination and one of the delete options.
-        If dir_count = True Then
+        ' Clearing needs real content in the destination, one of the delete options and something
+        ' in the list to export.
+        If dir_count = True And Me.ListView1.Items.Count > 0 Then
             If (delete_subfolder = True Or delete_files = True) Then
                 clear_destination()
             End If
@@ -204,6 +206,7 @@ Partial Public Class frmMain
 
         export_form.ShowDialog()
         export_form.BringToFront()
+        export_form.Dispose()
         Me.ProgressBar1.Value = 0
         Me.Cursor = Cursors.Arrow
 
@@ -342,13 +345,13 @@ Partial Public Class frmMain
 
                     Next
 
-                    ' Opening the selected item's file throws if it has been moved or deleted
-                    ' since it was listed.
-                    strStream = File.OpenRead(t.FolderName & t.FileName)
-
-
-                    img = Image.FromStream(strStream)
-                    strStream.Close()
+                    ' The selected item's file may have been moved or deleted since it was listed.
+                    If File.Exists(t.FolderName & t.FileName) Then
+                        strStream = File.OpenRead(t.FolderName & t.FileName)
+                        img = Image.FromStream(strStream)
+                        img.Dispose()
+                        strStream.Close()
+                    End If
                     lblCount.Text = CStr(Me.ListView1.Items.Count)
 
                     ' A positive unit_size is used as the per-item figure instead of the file's

@@ -170,6 +170,32 @@ Public Class ExportTests
     End Sub
 
     <Fact>
+    Public Sub AListWhoseFilesAreGoneExportsNothingAndLeavesTheDestination()
+        Dim source As String = NewFolder("source"), dest As String = NewFolder("dest")
+        File.WriteAllText(Path.Combine(dest, "old.txt"), "x")
+        Dim list As String = Path.Combine(source, "gone.dpf")
+        File.WriteAllLines(list, {"0,0,Default", Path.Combine(source, "gone.jpg")})
+        Dim main As frmMain = Nothing
+        Answering(Sub() main = StartMain(list), "No")
+        Try
+            SetDefault(dest)
+            ' Whatever box shows is closed: Cancel for the clearing dialog, OK for a message.
+            Dim shown As New List(Of String)
+            WhileRunning(Sub() main.btnTransferTo.PerformClick(),
+                Sub()
+                    For Each f As Form In OpenForms()
+                        Dim b As Button = If(FindButton(f, "Cancel"), FindButton(f, "OK"))
+                        If f IsNot main AndAlso f.Visible AndAlso b IsNot Nothing Then shown.Add(f.Text) : b.PerformClick() : Return
+                    Next
+                End Sub)
+            Assert.Equal({"Check file list!"}, shown)
+            Assert.Equal({"old.txt"}, Names(dest))
+        Finally
+            CloseMain(main)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ClearDestinationWithDeleteFilesRemovesOnlyFilesAndCancelKeepsThem()
         Dim dest As String = NewFolder("dest")
         File.WriteAllText(Path.Combine(dest, "old.txt"), "x")
@@ -191,17 +217,20 @@ Public Class ExportTests
     Public Sub ClearDestinationWithDeleteSubfolderKeepsFoldersAListedFileLiesIn()
         Dim source As String = NewFolder("source"), dest As String = NewFolder("dest")
         Dim keep As String = Path.Combine(dest, "keep"), old As String = Path.Combine(dest, "old", "inner")
-        Directory.CreateDirectory(keep) : Directory.CreateDirectory(old)
+        ' A listed file deeper down keeps the folders above it too.
+        Dim deep As String = Path.Combine(dest, "deep", "inner")
+        Directory.CreateDirectory(keep) : Directory.CreateDirectory(old) : Directory.CreateDirectory(deep)
         File.WriteAllText(Path.Combine(old, "x.txt"), "x")
         File.WriteAllText(Path.Combine(dest, "root.txt"), "x")
-        Dim main As frmMain = StartMain(MakePicture(keep, "p.jpg", 40, 30))
+        Dim main As frmMain = StartMain(MakePicture(keep, "p.jpg", 40, 30), MakePicture(deep, "q.jpg", 40, 30))
         Try
             SetDefault(dest)
             frmMain.delete_files = False : frmMain.delete_subfolder = True
             Answering(Sub() main.mnuClearDest.PerformClick(), "Delete")
-            Assert.Equal({"keep"}, Directory.GetDirectories(dest).Select(Function(d) Path.GetFileName(d)).ToArray())
+            Assert.Equal({"deep", "keep"}, Directory.GetDirectories(dest).Select(Function(d) Path.GetFileName(d)).OrderBy(Function(n) n, StringComparer.Ordinal).ToArray())
             Assert.Empty(Names(dest))
             Assert.True(File.Exists(Path.Combine(keep, "p.jpg")))
+            Assert.True(File.Exists(Path.Combine(deep, "q.jpg")))
         Finally
             CloseMain(main)
         End Try

@@ -91,6 +91,13 @@ Public Class MainWindowTests
             Assert.EndsWith("list.dpf", recent.Text)
             recent.PerformClick()
             Assert.Equal({a, b}, ListPaths(main))
+
+            ' A list whose first line can't be read is reported, and the next list still opens.
+            Dim bad As String = IO.Path.Combine(pics, "bad.dpf")
+            IO.File.WriteAllLines(bad, {"no header", a})
+            Assert.Equal({"What do you want to do?", "File error"}, Answering(Sub() ChoosingFile(Sub() main.mnuOpen.PerformClick(), bad), "No", "OK"))
+            Assert.Empty(Answering(Sub() ChoosingFile(Sub() main.mnuOpen.PerformClick(), list), "OK"))
+            Assert.Equal({a, b}, ListPaths(main))
         Finally
             CloseMain(main)
         End Try
@@ -113,6 +120,39 @@ Public Class MainWindowTests
             main.btnUp.PerformClick()
             Assert.Equal("abcd", order())
             Assert.True(main.ListView1.Items(2).Selected)
+            ' Home and End on an empty list move nothing.
+            CallPrivate(main, "clear_list")
+            CallPrivate(main, "ListView1_KeyDown", main.ListView1, New KeyEventArgs(Keys.Home))
+            CallPrivate(main, "ListView1_KeyDown", main.ListView1, New KeyEventArgs(Keys.End))
+        Finally
+            CloseMain(main)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DraggingARowMovesItAndDroppingAFolderImportsIt()
+        Dim pics As String = NewFolder("drag")
+        Dim a As String = MakePicture(pics, "a.jpg", 20, 20)
+        Dim b As String = MakePicture(pics, "b.jpg", 20, 20)
+        ' A folder whose name holds a dot is still a folder.
+        Dim dotted As String = IO.Path.Combine(pics, "john.doe")
+        IO.Directory.CreateDirectory(dotted)
+        Dim c As String = MakePicture(dotted, "c.jpg", 20, 20)
+        Dim main As frmMain = StartMain(a, b)
+        Try
+            main.ListView1.Items(0).Selected = True
+            Dim target As Rectangle = main.ListView1.Items(1).Bounds
+            Dim over As Point = main.ListView1.PointToScreen(New Point(target.X + 2, target.Bottom - 2))
+            Dim rows As New DragEventArgs(New DataObject(main.ListView1.SelectedItems), 0, over.X, over.Y, DragDropEffects.Move, DragDropEffects.None)
+            CallPrivate(main, "ListView1_DragOver", main.ListView1, rows)
+            Assert.Equal(DragDropEffects.Move, rows.Effect)
+            CallPrivate(main, "ListView1_DragDrop", main.ListView1, rows)
+            Assert.Equal({b, a}, ListPaths(main))
+
+            Dim folder As New DragEventArgs(New DataObject(DataFormats.FileDrop, {dotted}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.None)
+            CallPrivate(main, "ListView1_DragOver", main.ListView1, folder)
+            Assert.Empty(Answering(Sub() CallPrivate(main, "ListView1_DragDrop", main.ListView1, folder), "OK"))
+            Assert.Equal({b, a, c}, ListPaths(main))
         Finally
             CloseMain(main)
         End Try

@@ -49,8 +49,14 @@ Public Class OptionsTests
                     Assert.Equal(720D, f5.nudWidth.Value)
                     Assert.Equal(540D, f5.nudHeight.Value)
                     Assert.Equal({0, 1}, f5.CheckedListBox1.CheckedIndices.Cast(Of Integer)())
-                    f5.btnOK.PerformClick()
+                    ' A cleared or mistyped prefix leaves the number; 4Gb is a size like the others.
+                    f5.txtPrefix.Text = ""
+                    f5.txtPrefix.Text = "12a_"
+                    Assert.Equal(1D, f5.nudPrefix.Value)
+                    f5.cbxDest_Size.SelectedIndex = 9
+                    Assert.Equal({"Device parameters changed"}, Answering(Sub() f5.btnOK.PerformClick(), "No"))
                 End Sub)
+            Assert.Equal(4194304, frmMain.dest_size)
             Assert.Equal("Philips DPF", frmMain.current_devicename)
             Assert.Equal(2, frmMain.current_device)
             Assert.Equal(720, frmMain.exp_width)
@@ -106,6 +112,18 @@ Public Class OptionsTests
                     f5.btnCancel.PerformClick()
                 End Sub)
             Assert.Equal("0", ConfigOpt.GetOption("current_device"))
+            ' New takes devices up to the 25th.
+            For k As Integer = 9 To 21
+                ConfigOpt.SetOption("device" & k, before(0).Replace("Default%", "Device " & k & "%"))
+            Next
+            ConfigOpt.SetOption("no_devices", "22")
+            Handling(Of Form5)(Sub() main.mnuSetDest.PerformClick(),
+                Sub(f5)
+                    add_device(f5, "Device 22")
+                    Assert.Equal("Device 22", f5.cbxDevice.Text)
+                    f5.btnCancel.PerformClick()
+                End Sub)
+            Assert.Equal("23", ConfigOpt.GetOption("no_devices"))
         Finally
             CloseMain(main)
         End Try
@@ -200,6 +218,12 @@ Public Class OptionsTests
             main.ListView1.Items(0).Selected = True
             Answering(Sub() main.mnuPaste.PerformClick(), "Below")
             Assert.Equal({a, d, c, b}, ListPaths(main))
+            ' The selected item's file may have gone since it was listed.
+            Dim e As String = MakePicture(folder, "e.jpg", 40, 30)
+            CopyFiles(e)
+            IO.File.Delete(a)
+            Answering(Sub() main.mnuPaste.PerformClick(), "Above")
+            Assert.Equal({e, a, d, c, b}, ListPaths(main))
         Finally
             CloseMain(main)
         End Try

@@ -139,6 +139,21 @@ Public Class PreviewTests
 
             CallPrivate(main, "ListView1_KeyDown", main.ListView1, New KeyEventArgs(Keys.Delete))
             Assert.Equal(b, frm2.Text)
+
+            ' A window dragged wider keeps its width, and its height follows the picture.
+            Dim start As Size = frm2.Size
+            CallPrivate(frm2, "frmMagnifier_ResizeBegin", frm2, EventArgs.Empty)
+            frm2.Size = New Size(start.Width + 100, start.Height)
+            CallPrivate(frm2, "frmMagnifier_ResizeEnd", frm2, EventArgs.Empty)
+            Assert.Equal(New Size(start.Width + 100, CInt((start.Width + 100) * 3 / 4)), frm2.Size)
+
+            ' A sound file has no shape to keep and is not missing.
+            Dim sound As String = IO.Path.Combine(folder, "s.mp3")
+            IO.File.WriteAllText(sound, "not a picture")
+            ConfigOpt.SetOption("use_WMP", "True")
+            frm2.show_file(sound)
+            CallPrivate(frm2, "frmMagnifier_ResizeBegin", frm2, EventArgs.Empty)
+            Assert.Empty(Answering(Sub() CallPrivate(frm2, "frmMagnifier_ResizeEnd", frm2, EventArgs.Empty), "OK"))
         Finally
             CloseMain(main)
         End Try
