@@ -11,7 +11,7 @@ Public Class frmMagnifier
     Private Shared Mag_Old_Ht, Mag_Old_Wd As Integer
     Private Shared Size_Checked As Boolean
 
-    Private Sub Form2_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMagnifier_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         frmMain.large_on = True
         frmMain.mnumagnifier.Checked = True
@@ -44,7 +44,7 @@ Public Class frmMagnifier
         pbox = PictureBox1
 
     End Sub
-    Private Sub Form2_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
+    Private Sub frmMagnifier_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
 
         frmMain.large_on = False
         frmMain.mnumagnifier.Checked = False
@@ -222,10 +222,10 @@ Public Class frmMagnifier
     End Sub
 
     ''' <summary>
-    ''' Repeats the reset and save from Form2_Closed. If both run, the same values are simply
+    ''' Repeats the reset and save from frmMagnifier_Closed. If both run, the same values are simply
     ''' written again.
     ''' </summary>
-    Private Sub Form2_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+    Private Sub frmMagnifier_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
 
         frmMain.large_on = False
         frmMain.mnumagnifier.Checked = False

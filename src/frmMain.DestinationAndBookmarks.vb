@@ -646,7 +646,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Toggles the menu tick and stores the new state in My.Settings.
     ''' </summary>
-    Private Sub MnuDeleteRotatedFile_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuDeleteRotatedFile.Click
+    Private Sub MnuDeleteRotatedFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuDeleteRotatedFile.Click
         If MnuDeleteRotatedFile.Checked = False Then
             MnuDeleteRotatedFile.Checked = True
             My.Settings.frmMainMnu_Delete_Rotate = True

@@ -441,7 +441,7 @@ done:
 
     End Sub
 
-    Private Sub btndpf_Click1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btndpf.Click
+    Private Sub btndpf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btndpf.Click
         show_dpf()
     End Sub
 

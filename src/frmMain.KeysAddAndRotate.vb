@@ -268,7 +268,7 @@ Partial Public Class frmMain
 
     '********************************************************************************
 
-    Private Sub Form1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
+    Private Sub frmMain_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
 
         ' Alt+R - reset layout
         If e.KeyCode = Keys.R And e.Shift = False And e.Control = False And e.Alt Then

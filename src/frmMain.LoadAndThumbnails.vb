@@ -529,7 +529,7 @@ Partial Public Class frmMain
         ListView1.Focus()
     End Sub
 
-    Private Sub Form1_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub frmMain_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
         ' Settings are stored before exit_check runs, and e.Cancel is never set, so the form
         ' closes whatever the answer to the save prompt.
@@ -595,7 +595,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Unlike btnClear_Click, this leaves the bookmarks and the bookmarks window as they are.
     ''' </summary>
-    Private Sub mnuClear_Click1(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuClear.Click
+    Private Sub mnuClear_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuClear.Click
         Dim response As MsgBoxResult = MessageBox.Show("Clear everything in the list?", "Are you sure?!!!", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
         If response = Windows.Forms.DialogResult.Yes Then
             clear_list()

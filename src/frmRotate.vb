@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Public Class frmRotate
     Public file_label As Windows.Forms.Label
 
-    Private Sub Form7_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmRotate_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         '+++++++++++++++++++++
         ' Used to display image rotation
         '+++++++++++++++++++++
