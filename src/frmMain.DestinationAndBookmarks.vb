@@ -33,7 +33,7 @@ Partial Public Class frmMain
     Friend WithEvents mnuSmallFont As System.Windows.Forms.MenuItem
     Friend WithEvents mnuMediumFont As System.Windows.Forms.MenuItem
     Friend WithEvents mnuLargeFont As System.Windows.Forms.MenuItem
-    Private Shared frm3 As frmDPFPreview
+    Private Shared frmDpf As frmDPFPreview
     Public Shared bookmarks_visible As Boolean 'bookmark form visible?
 
     ''' <summary>
@@ -132,8 +132,8 @@ Partial Public Class frmMain
             Exit Sub
         Else
             'check it exists
-            Dim fs = CreateObject("Scripting.FileSystemObject")
-            If Not fs.folderExists(strFolderName) Then
+            Dim fso = CreateObject("Scripting.FileSystemObject")
+            If Not fso.folderExists(strFolderName) Then
                 MessageBox.Show(" Please set the destination! ", "Previous destination disappeared!", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
                 Me.Cursor = Cursors.Arrow
                 Dim frmOptions As New Form5
@@ -193,61 +193,61 @@ Partial Public Class frmMain
         ConfigOpt.SetOption("frm_magnify_y", 5)
         ConfigOpt.SetOption("frm_magnify_height", 380)
         ConfigOpt.SetOption("frm_magnify_width", 510)
-        If Not IsNothing(frm2) Then
-            If frm2.IsDisposed = False Then
-                Me.AddOwnedForm(frm2)
-                frm2.Show()
+        If Not IsNothing(frmMagnify) Then
+            If frmMagnify.IsDisposed = False Then
+                Me.AddOwnedForm(frmMagnify)
+                frmMagnify.Show()
             Else
-                frm2 = New frmMagnifier
-                Me.AddOwnedForm(frm2)
-                frm2.Show()
+                frmMagnify = New frmMagnifier
+                Me.AddOwnedForm(frmMagnify)
+                frmMagnify.Show()
             End If
         Else
-            frm2 = New frmMagnifier
-            Me.AddOwnedForm(frm2)
-            frm2.Show()
+            frmMagnify = New frmMagnifier
+            Me.AddOwnedForm(frmMagnify)
+            frmMagnify.Show()
         End If
         ' Position and size are set after Show, so they apply whether the magnifier was reused or
         ' newly created.
-        frm2.Location = New Point(415, 5)
-        frm2.Size = New Size(510, 380)
+        frmMagnify.Location = New Point(415, 5)
+        frmMagnify.Size = New Size(510, 380)
         large_on = True
         If ListView1.SelectedItems.Count > 0 Then
             ti = CType(ListView1.SelectedItems(0).Tag, TagItem)
             ' Shows the selected file, or else the first file, which is also selected so the list
             ' and the magnifier agree.
-            frm2.show_file(ti.FolderName & ti.FileName)
+            frmMagnify.show_file(ti.FolderName & ti.FileName)
         ElseIf ListView1.Items.Count <> 0 Then
             ti = CType(ListView1.Items(0).Tag, TagItem)
-            frm2.show_file(ti.FolderName & ti.FileName)
+            frmMagnify.show_file(ti.FolderName & ti.FileName)
             ListView1.Items(0).Selected = True
         End If
         ListView1.Focus()
         ConfigOpt.SetOption("frm_dpf_x", 415) 'reset so can follow up for next use
         ConfigOpt.SetOption("frm_dpf_y", 382)
-        If Not IsNothing(frm3) Then
+        If Not IsNothing(frmDpf) Then
             ' If the preview is paused, it is only closed and the sub returns. dpf_on, the
             ' bookmarks form and do_not_show are then left as they were.
-            If frm3.paused = True Then
-                frm3.paused = False
+            If frmDpf.paused = True Then
+                frmDpf.paused = False
                 'prevent formatchange event being invoked
-                frm3.Close()
+                frmDpf.Close()
                 Exit Sub
             End If
-            If frm3.IsDisposed = False Then
-                Me.AddOwnedForm(frm3)
-                frm3.Show()
+            If frmDpf.IsDisposed = False Then
+                Me.AddOwnedForm(frmDpf)
+                frmDpf.Show()
             Else
-                frm3 = New frmDPFPreview
-                Me.AddOwnedForm(frm3)
-                frm3.Show()
+                frmDpf = New frmDPFPreview
+                Me.AddOwnedForm(frmDpf)
+                frmDpf.Show()
             End If
         Else
-            frm3 = New frmDPFPreview
-            Me.AddOwnedForm(frm3)
-            frm3.Show()
+            frmDpf = New frmDPFPreview
+            Me.AddOwnedForm(frmDpf)
+            frmDpf.Show()
         End If
-        frm3.Location = New Point(415, 382)
+        frmDpf.Location = New Point(415, 382)
         dpf_on = True
         ' Unlike the magnifier and the preview, the bookmarks form is not added as an owned form.
         If Not IsNothing(frmBkMks) Then

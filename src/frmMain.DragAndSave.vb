@@ -370,7 +370,7 @@ Partial Public Class frmMain
         If large_on = False Then
             Exit Sub
         Else
-            frm2.show_file(ti.FolderName + ti.FileName)
+            frmMagnify.show_file(ti.FolderName + ti.FileName)
             GC.Collect()
         End If
     End Sub
@@ -382,12 +382,12 @@ Partial Public Class frmMain
         ti = ListView1.Items(pic_index).Tag
 
 
-        ' The interval is reread from frm3.speed on every tick, so a speed change applies from the
+        ' The interval is reread from frmDpf.speed on every tick, so a speed change applies from the
         ' next picture.
-        Timer1.Interval = frm3.speed
+        Timer1.Interval = frmDpf.speed
         If ListView1.Items.Count > 0 Then
-            frm3.dpfpbox.Image = Nothing
-            frm3.show_file(ti.FolderName + ti.FileName)
+            frmDpf.dpfpbox.Image = Nothing
+            frmDpf.show_file(ti.FolderName + ti.FileName)
             pic_index = pic_index + 1
             ' pic_index wraps to 0 after the last row, so the preview loops.
             If pic_index = ListView1.Items.Count Then pic_index = 0
@@ -451,7 +451,7 @@ done:
             mnuShow_dpf.Checked = True
             show_dpf()
         Else
-            frm3.Close()
+            frmDpf.Close()
         End If
     End Sub
 

@@ -29,7 +29,7 @@ Partial Public Class frmMain
         ' The DoEvents call lets the wait cursor appear before the folder scans start.
         Me.Cursor = Cursors.WaitCursor
         Application.DoEvents()
-        Dim info
+        Dim fso
         ' The shared folder name is overwritten on every export attempt.
         strFolderName = file_destination
         If strFolderName = "" Then
@@ -42,15 +42,15 @@ Partial Public Class frmMain
             Me.Cursor = Cursors.Arrow
             ' Form5 opens modeless, so the export does not resume after a destination is chosen;
             ' the user must start it again.
-            Dim f As New Form5
-            Me.AddOwnedForm(f)
-            f.Show()
+            Dim frmOptions As New Form5
+            Me.AddOwnedForm(frmOptions)
+            frmOptions.Show()
             Exit Sub
         End If
 
         ' This late-bound FileSystemObject is only used here for the existence check.
-        info = CreateObject("Scripting.FileSystemObject")
-        If Not info.folderExists(strFolderName) Then
+        fso = CreateObject("Scripting.FileSystemObject")
+        If Not fso.folderExists(strFolderName) Then
 
             MessageBox.Show(" Please set the destination! ", _
                            "Previous destination disappeared!", _
@@ -60,16 +60,16 @@ Partial Public Class frmMain
 
 
             Me.Cursor = Cursors.Arrow
-            Dim d As New Form5
-            Me.AddOwnedForm(d)
-            d.Show()
+            Dim frmOptions As New Form5
+            Me.AddOwnedForm(frmOptions)
+            frmOptions.Show()
             Exit Sub
         End If
         ' Decides whether the destination already holds content. Names starting with "._" and
         ' files with the listed system extensions are ignored. A name without a dot yields the
         ' whole path as its "extension", so it counts as content.
         For Each strt In IO.Directory.GetFiles(strFolderName)
-            m = info.GetFolder(strFolderName)
+            m = fso.GetFolder(strFolderName)
             clash = (Strings.Left((strt.Substring(strt.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1).ToLower), 2) <> "._") And _
                       (strt <> "") And _
                       ((strt.Substring(strt.LastIndexOf(".") + 1)).ToLower <> "db") And _

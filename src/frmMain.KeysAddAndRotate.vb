@@ -9,7 +9,7 @@ Partial Public Class frmMain
 
     Shared changing_thumbnails As Boolean
     Public Shared unsupported_file_count As Integer
-    Public Shared frm7 As frmRotate
+    Public Shared frmRotator As frmRotate
     Public Shared file_extensions As String
     Public Shared dest_size As Integer
     Public Shared new_file As Boolean
@@ -125,7 +125,7 @@ Partial Public Class frmMain
             If large_on Then
                 Dim SelectedItem As ListViewItem = ListView1.Items(0)
                 ti = CType(SelectedItem.Tag, TagItem)
-                frm2.show_file(ti.FolderName & ti.FileName)
+                frmMagnify.show_file(ti.FolderName & ti.FileName)
             End If
 
 
@@ -147,7 +147,7 @@ Partial Public Class frmMain
             If large_on Then
                 Dim SelectedItem As ListViewItem = ListView1.Items(ListView1.Items.Count - 1)
                 ti = CType(SelectedItem.Tag, TagItem)
-                frm2.show_file(ti.FolderName & ti.FileName)
+                frmMagnify.show_file(ti.FolderName & ti.FileName)
             End If
 
         End If
@@ -182,7 +182,7 @@ Partial Public Class frmMain
                     If large_on Then
                         SelectedItem = ListView1.Items(index - 1)
                         ti = CType(SelectedItem.Tag, TagItem)
-                        frm2.show_file(ti.FolderName & ti.FileName)
+                        frmMagnify.show_file(ti.FolderName & ti.FileName)
                     End If
                 End If
             End If
@@ -217,7 +217,7 @@ Partial Public Class frmMain
                     If large_on Then
                         Dim SelectedItem As ListViewItem = ListView1.Items(index + 1)
                         ti = CType(SelectedItem.Tag, TagItem)
-                        frm2.show_file(ti.FolderName & ti.FileName)
+                        frmMagnify.show_file(ti.FolderName & ti.FileName)
                     End If
                 End If
             End If
@@ -348,7 +348,7 @@ Partial Public Class frmMain
                 If large_on = True And Me.ListView1.Items.Count = 1 Then
                     Dim SelectedItem As ListViewItem = ListView1.Items(0)
                     ti = CType(SelectedItem.Tag, TagItem)
-                    frm2.show_file(ti.FolderName & ti.FileName)
+                    frmMagnify.show_file(ti.FolderName & ti.FileName)
                 End If
 
                 ' While changing_thumbnails is set, the count and size labels are left alone.
@@ -446,11 +446,11 @@ Partial Public Class frmMain
         ' first stops a value from an earlier run triggering a reload.
         new_file = False
 
-        Dim frm2 As New frmFileFixer
-        frm2.filename = ""
+        Dim frmFixer As New frmFileFixer
+        frmFixer.filename = ""
 
 
-        frm2.ShowDialog()
+        frmFixer.ShowDialog()
 
         ' Only a "save as" in the fixer sets new_file, and the new file then replaces the list.
         If new_file = True Then
@@ -465,11 +465,11 @@ Partial Public Class frmMain
 
         new_file = False
 
-        Dim frm2 As New frmFileFixer
-        frm2.filename = filename
+        Dim frmFixer As New frmFileFixer
+        frmFixer.filename = filename
 
 
-        frm2.ShowDialog()
+        frmFixer.ShowDialog()
 
         If new_file = True Then
             open_file = new_filename
@@ -522,25 +522,25 @@ Partial Public Class frmMain
                     Dim called_from_menu As Boolean = False
                     Dim reload As Boolean = False
 
-                    ' frm7 is a progress window. It is recreated when missing or disposed, and it
+                    ' frmRotator is a progress window. It is recreated when missing or disposed, and it
                     ' is disposed after each file, so every item gets a fresh one.
-                    If Not IsNothing(frm7) Then
-                        If Not frm7.IsDisposed Then
-                            Me.AddOwnedForm(frm7)
-                            frm7.Show()
+                    If Not IsNothing(frmRotator) Then
+                        If Not frmRotator.IsDisposed Then
+                            Me.AddOwnedForm(frmRotator)
+                            frmRotator.Show()
 
                         Else
-                            frm7 = New frmRotate
-                            Me.AddOwnedForm(frm7)
-                            frm7.Show()
+                            frmRotator = New frmRotate
+                            Me.AddOwnedForm(frmRotator)
+                            frmRotator.Show()
                         End If
                     Else
-                        frm7 = New frmRotate
-                        Me.AddOwnedForm(frm7)
-                        frm7.Show()
+                        frmRotator = New frmRotate
+                        Me.AddOwnedForm(frmRotator)
+                        frmRotator.Show()
                     End If
 
-                    frm7.file_label.Text = "Rotating " & ti.FileName & ". This might take some time!"
+                    frmRotator.file_label.Text = "Rotating " & ti.FileName & ". This might take some time!"
                     Me.btnRotate_right.Enabled = False
                     Me.btnRotate_left.Enabled = False
                     Application.DoEvents()
@@ -599,7 +599,7 @@ Partial Public Class frmMain
                     ' add_file appended the rotated file as the last item; the old item is removed
                     ' and that new one is moved back into the old position, so the order is kept.
                     ListView1.Items.Insert(int_item, item).EnsureVisible()
-                    frm7.Dispose()
+                    frmRotator.Dispose()
                     item.Selected = True
                     ListView1.EndUpdate()
                     ProgressBar1.Value = 0
@@ -618,7 +618,7 @@ Partial Public Class frmMain
 
                     Me.btnRotate_right.Enabled = True
                     Me.btnRotate_left.Enabled = True
-                    If large_on Then frm2.show_file(ti.FolderName & ti.FileName)
+                    If large_on Then frmMagnify.show_file(ti.FolderName & ti.FileName)
                     If reload Then show_dpf()
 
                 Case Else
@@ -747,22 +747,22 @@ Partial Public Class frmMain
         ' With no destination set, the destination form is opened instead of a folder.
         If dst = "" Then
             MessageBox.Show("Please set the destination!", "Can't find the folder!", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
-            Dim frm8 As New Form5
-            Me.AddOwnedForm(frm8)
-            frm8.Show()
+            Dim frmOptions As New Form5
+            Me.AddOwnedForm(frmOptions)
+            frmOptions.Show()
             Exit Sub
 
         End If
 
-        Dim objDummy As Object
+        Dim fso As Object
         ' Late-bound COM object, so folderExists is resolved at run time.
-        objDummy = CreateObject("Scripting.FileSystemObject")
+        fso = CreateObject("Scripting.FileSystemObject")
         ' Checks if folder exists
-        If Not objDummy.folderExists(dst) Then
+        If Not fso.folderExists(dst) Then
             MessageBox.Show("Please set the destination!", "Previous destination disappeared!", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
-            Dim frm8 As New Form5
-            Me.AddOwnedForm(frm8)
-            frm8.Show()
+            Dim frmOptions As New Form5
+            Me.AddOwnedForm(frmOptions)
+            frmOptions.Show()
             Exit Sub
         End If
 

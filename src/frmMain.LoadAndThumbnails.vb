@@ -167,8 +167,8 @@ Partial Public Class frmMain
         ElseIf unsupported_file_count > 0 And Me.missing_file_count = 0 Then
             Dim response As MsgBoxResult = MessageBox.Show("There are " & Me.unsupported_file_count.ToString & " unsupported files, do you want to change the supported file types?", "Problems with items in DPF file", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
             If response = Windows.Forms.DialogResult.Yes Then
-                Dim f5 As New Form5
-                f5.Show()
+                Dim frmOptions As New Form5
+                frmOptions.Show()
             End If
             success = True
 
@@ -309,8 +309,8 @@ Partial Public Class frmMain
         ElseIf unsupported_file_count > 0 And Me.missing_file_count = 0 Then
             Dim response As MsgBoxResult = MessageBox.Show("There are " & Me.unsupported_file_count.ToString & " unsupported files, do you want to change the supported file types?", "Problems with items in DPF file", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
             If response = Windows.Forms.DialogResult.Yes Then
-                Dim f5 As New Form5
-                f5.Show()
+                Dim frmOptions As New Form5
+                frmOptions.Show()
             End If
             success = True
 
@@ -400,7 +400,7 @@ Partial Public Class frmMain
         list_size = Nothing
 
         If large_on = True Then frmMagnifier.pbox.Image = Nothing
-        If dpf_on = True Then frm3.dpfpbox.Image = Nothing
+        If dpf_on = True Then frmDpf.dpfpbox.Image = Nothing
 
         btnSave.Enabled = False
         btnClear.Enabled = False
@@ -428,39 +428,39 @@ Partial Public Class frmMain
             ' Closing through the menu clears large_on here rather than through toggle_preview.
             large_on = False
             mnuShow_magnifier.Checked = False
-            frm2.Close()
+            frmMagnify.Close()
         End If
 
     End Sub
 
     Private Sub toggle_preview()
         If large_on = False Then 'if preview NOT active
-            If IsNothing(frm2) = False Then
-                If frm2.IsDisposed = False Then
-                    frm2.Show()
+            If IsNothing(frmMagnify) = False Then
+                If frmMagnify.IsDisposed = False Then
+                    frmMagnify.Show()
                 Else
-                    frm2 = New frmMagnifier
-                    frm2.Show()
+                    frmMagnify = New frmMagnifier
+                    frmMagnify.Show()
                 End If
             Else
-                frm2 = New frmMagnifier
-                frm2.Show()
+                frmMagnify = New frmMagnifier
+                frmMagnify.Show()
             End If
 
             large_on = True
             If ListView1.SelectedItems.Count > 0 Then 'if there are items AND one of them is highlighted
                 ti = ListView1.SelectedItems.Item(0).Tag
-                frm2.show_file(ti.FolderName & ti.FileName)
+                frmMagnify.show_file(ti.FolderName & ti.FileName)
             Else 'if there isnt one highlighted (default first launched from 2, or)
                 If ListView1.Items.Count <> 0 Then
                     ti = ListView1.Items.Item(0).Tag
-                    frm2.show_file(ti.FolderName & ti.FileName)
+                    frmMagnify.show_file(ti.FolderName & ti.FileName)
                     ListView1.Items(0).Selected = True
                 End If
             End If
         Else ' if preview active turn it off
-            ' Turning the preview off disposes frm2, so the next toggle creates a new window.
-            frm2.Dispose()
+            ' Turning the preview off disposes frmMagnify, so the next toggle creates a new window.
+            frmMagnify.Dispose()
             large_on = False
         End If
         Me.ListView1.Focus()
@@ -469,16 +469,16 @@ Partial Public Class frmMain
     Private Sub show_preview()
 
         If large_on = False Then 'if preview NOT active
-            If IsNothing(frm2) = False Then
-                If frm2.IsDisposed = False Then
-                    frm2.Show()
+            If IsNothing(frmMagnify) = False Then
+                If frmMagnify.IsDisposed = False Then
+                    frmMagnify.Show()
                 Else
-                    frm2 = New frmMagnifier
-                    frm2.Show()
+                    frmMagnify = New frmMagnifier
+                    frmMagnify.Show()
                 End If
             Else
-                frm2 = New frmMagnifier
-                frm2.Show()
+                frmMagnify = New frmMagnifier
+                frmMagnify.Show()
             End If
             large_on = True
         End If
@@ -486,36 +486,36 @@ Partial Public Class frmMain
         ' item is selected.
         If ListView1.SelectedItems.Count > 0 Then ' if there are items AND one of them is highlighted
             ti = ListView1.SelectedItems.Item(0).Tag
-            frm2.show_file(ti.FolderName & ti.FileName)
+            frmMagnify.show_file(ti.FolderName & ti.FileName)
         End If
         Me.ListView1.Focus()
     End Sub
 
     Private Sub show_dpf()
         If dpf_on = False Then
-            If IsNothing(frm3) = False Then
+            If IsNothing(frmDpf) = False Then
                 ' A paused preview is unpaused and closed, and the method returns without setting
                 ' dpf_on.
-                If frm3.paused = True Then
-                    frm3.paused = False
-                    frm3.Close()
+                If frmDpf.paused = True Then
+                    frmDpf.paused = False
+                    frmDpf.Close()
                     Exit Sub
                 Else
-                    If frm3.IsDisposed = False Then
-                        frm3.Show()
+                    If frmDpf.IsDisposed = False Then
+                        frmDpf.Show()
                     Else
-                        frm3 = New frmDPFPreview
-                        frm3.Show()
+                        frmDpf = New frmDPFPreview
+                        frmDpf.Show()
                     End If
                 End If
             Else
-                frm3 = New frmDPFPreview
-                frm3.Show()
+                frmDpf = New frmDPFPreview
+                frmDpf.Show()
             End If
             dpf_on = True
 
         Else
-            frm3.Close()
+            frmDpf.Close()
             dpf_on = False
         End If
         ' pic_index points at the selected item, or at the first item when none is selected.
@@ -550,15 +550,15 @@ Partial Public Class frmMain
                     frmMagnifier.myprocess = Nothing
                 End If
             End If
-            ConfigOpt.SetOption("frm_magnify_height", frm2.Size.Height.ToString)
-            ConfigOpt.SetOption("frm_magnify_width", frm2.Size.Width.ToString)
-            ConfigOpt.SetOption("frm_magnify_x", frm2.Location.X.ToString)
-            ConfigOpt.SetOption("frm_magnify_y", frm2.Location.Y.ToString)
+            ConfigOpt.SetOption("frm_magnify_height", frmMagnify.Size.Height.ToString)
+            ConfigOpt.SetOption("frm_magnify_width", frmMagnify.Size.Width.ToString)
+            ConfigOpt.SetOption("frm_magnify_x", frmMagnify.Location.X.ToString)
+            ConfigOpt.SetOption("frm_magnify_y", frmMagnify.Location.Y.ToString)
         End If
-        ' frm3 must exist here, because its location is read whether or not the frame preview is
+        ' frmDpf must exist here, because its location is read whether or not the frame preview is
         ' on.
-        ConfigOpt.SetOption("frm_dpf_x", frm3.Location.X.ToString)
-        ConfigOpt.SetOption("frm_dpf_y", frm3.Location.Y.ToString)
+        ConfigOpt.SetOption("frm_dpf_x", frmDpf.Location.X.ToString)
+        ConfigOpt.SetOption("frm_dpf_y", frmDpf.Location.Y.ToString)
         ConfigOpt.Store()
         My.Settings.Save()
         Call exit_check()
@@ -568,8 +568,8 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub mnuSetDest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSetDest.Click
-        Dim form5 As New Form5
-        form5.ShowDialog()
+        Dim frmOptions As New Form5
+        frmOptions.ShowDialog()
     End Sub
 
     Private Sub mnuSaveAs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSaveAs.Click

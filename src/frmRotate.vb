@@ -8,7 +8,7 @@ Public Class frmRotate
         ' Used to display image rotation
         '+++++++++++++++++++++
 
-        frmMain.frm7 = Me
+        frmMain.frmRotator = Me
         file_label = Label1
 
     End Sub

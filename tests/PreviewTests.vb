@@ -8,7 +8,7 @@ Public Class PreviewTests
     End Sub
 
     Private Function Preview(ByVal main As frmMain) As frmDPFPreview
-        Return CType(GetPrivate(main, "frm3"), frmDPFPreview)
+        Return CType(GetPrivate(main, "frmDpf"), frmDPFPreview)
     End Function
 
     Private Sub Tick(ByVal main As frmMain)
@@ -32,20 +32,20 @@ Public Class PreviewTests
         Dim main As frmMain = StartMain()
         Try
             ClickButton(main.btndpf)
-            Dim frm3 As frmDPFPreview = Preview(main)
-            frm3.show_file(wide)
+            Dim frmDpf As frmDPFPreview = Preview(main)
+            frmDpf.show_file(wide)
             ' The default device is 800 x 600: a 320 x 240 frame, the picture 320 x 80 across its middle.
-            Dim frame As Bitmap = CType(frm3.dpfpbox.Image, Bitmap)
+            Dim frame As Bitmap = CType(frmDpf.dpfpbox.Image, Bitmap)
             Assert.Equal(New Size(320, 240), frame.Size)
             Assert.Equal(Color.Black.ToArgb, frame.GetPixel(160, 20).ToArgb)
             Assert.InRange(CInt(frame.GetPixel(160, 120).B), 150, 220)
-            Assert.Equal("wide.jpg", frm3.Text)
+            Assert.Equal("wide.jpg", frmDpf.Text)
 
             ' "Use original size" (0 x 0) gives a frame of the picture's own shape.
             frmMain.exp_width = 0
             frmMain.exp_height = 0
-            frm3.show_file(wide)
-            Assert.Equal(New Size(320, 80), frm3.dpfpbox.Image.Size)
+            frmDpf.show_file(wide)
+            Assert.Equal(New Size(320, 80), frmDpf.dpfpbox.Image.Size)
         Finally
             CloseMain(main)
         End Try
@@ -55,12 +55,12 @@ Public Class PreviewTests
     Public Sub TimerTickWalksTheListAtTheChosenSpeedAndWraps()
         Dim main As frmMain = StartSlideshow()
         Try
-            Dim frm3 As frmDPFPreview = Preview(main)
-            frm3.nudSpeed.Value = 3
+            Dim frmDpf As frmDPFPreview = Preview(main)
+            frmDpf.nudSpeed.Value = 3
             Dim shown As New List(Of String)
             For k As Integer = 1 To 4
                 Tick(main)
-                shown.Add(frm3.Text)
+                shown.Add(frmDpf.Text)
             Next
             Assert.Equal({"a.jpg", "b.jpg", "c.jpg", "a.jpg"}, shown)
             Assert.Equal(3000.0, main.Timer1.Interval)
@@ -73,20 +73,20 @@ Public Class PreviewTests
     Public Sub PausedPreviewDoesNotAdvanceAndReopensOnceClosed()
         Dim main As frmMain = StartSlideshow()
         Try
-            Dim frm3 As frmDPFPreview = Preview(main)
+            Dim frmDpf As frmDPFPreview = Preview(main)
             Tick(main)
-            frm3.btnPause.PerformClick()
+            frmDpf.btnPause.PerformClick()
             Assert.False(frmMain.dpf_on)
             Tick(main)
-            Assert.Equal("a.jpg", frm3.Text)
+            Assert.Equal("a.jpg", frmDpf.Text)
 
-            frm3.btnPause.PerformClick()
+            frmDpf.btnPause.PerformClick()
             Tick(main)
-            Assert.Equal("b.jpg", frm3.Text)
+            Assert.Equal("b.jpg", frmDpf.Text)
 
             ' A paused preview closed from its window leaves the button to open a new one.
-            frm3.btnPause.PerformClick()
-            frm3.Close()
+            frmDpf.btnPause.PerformClick()
+            frmDpf.Close()
             ClickButton(main.btndpf)
             Assert.True(frmMain.dpf_on)
             Assert.True(Preview(main).Visible)
@@ -100,10 +100,10 @@ Public Class PreviewTests
         Dim main As frmMain = StartMain()
         Try
             main.mnuShow_dpf.PerformClick()
-            Dim frm3 As frmDPFPreview = Preview(main)
+            Dim frmDpf As frmDPFPreview = Preview(main)
             Assert.True(main.btndpf.Checked)
-            frm3.Location = New Point(300, 200)
-            frm3.Close()
+            frmDpf.Location = New Point(300, 200)
+            frmDpf.Close()
             Assert.False(frmMain.dpf_on)
             Assert.False(main.mnuShow_dpf.Checked)
             Assert.False(main.btndpf.Checked)
@@ -125,35 +125,35 @@ Public Class PreviewTests
         Dim main As frmMain = StartMain(a, b, c)
         Try
             main.mnuShow_magnifier.PerformClick()
-            Dim frm2 As frmMagnifier = CType(GetPrivate(main, "frm2"), frmMagnifier)
-            Assert.Equal(a, frm2.Text)
+            Dim frmMagnify As frmMagnifier = CType(GetPrivate(main, "frmMagnify"), frmMagnifier)
+            Assert.Equal(a, frmMagnify.Text)
 
             main.ListView1.Items(0).Selected = False
             main.ListView1.Items(1).Selected = True
             CallPrivate(main, "ListView1_Click", main.ListView1, EventArgs.Empty)
-            Assert.Equal(b, frm2.Text)
+            Assert.Equal(b, frmMagnify.Text)
 
             Assert.Empty(Answering(Sub() CallPrivate(main, "ListView1_KeyDown", main.ListView1, New KeyEventArgs(Keys.Down)), "OK"))
-            Assert.Equal(c, frm2.Text)
-            Assert.Equal(New Size(60, 30), frm2.PictureBox1.Image.Size)
+            Assert.Equal(c, frmMagnify.Text)
+            Assert.Equal(New Size(60, 30), frmMagnify.PictureBox1.Image.Size)
 
             CallPrivate(main, "ListView1_KeyDown", main.ListView1, New KeyEventArgs(Keys.Delete))
-            Assert.Equal(b, frm2.Text)
+            Assert.Equal(b, frmMagnify.Text)
 
             ' A window dragged wider keeps its width, and its height follows the picture.
-            Dim start As Size = frm2.Size
-            CallPrivate(frm2, "frmMagnifier_ResizeBegin", frm2, EventArgs.Empty)
-            frm2.Size = New Size(start.Width + 100, start.Height)
-            CallPrivate(frm2, "frmMagnifier_ResizeEnd", frm2, EventArgs.Empty)
-            Assert.Equal(New Size(start.Width + 100, CInt((start.Width + 100) * 3 / 4)), frm2.Size)
+            Dim start As Size = frmMagnify.Size
+            CallPrivate(frmMagnify, "frmMagnifier_ResizeBegin", frmMagnify, EventArgs.Empty)
+            frmMagnify.Size = New Size(start.Width + 100, start.Height)
+            CallPrivate(frmMagnify, "frmMagnifier_ResizeEnd", frmMagnify, EventArgs.Empty)
+            Assert.Equal(New Size(start.Width + 100, CInt((start.Width + 100) * 3 / 4)), frmMagnify.Size)
 
             ' A sound file has no shape to keep and is not missing.
             Dim sound As String = IO.Path.Combine(folder, "s.mp3")
             IO.File.WriteAllText(sound, "not a picture")
             ConfigOpt.SetOption("use_WMP", "True")
-            frm2.show_file(sound)
-            CallPrivate(frm2, "frmMagnifier_ResizeBegin", frm2, EventArgs.Empty)
-            Assert.Empty(Answering(Sub() CallPrivate(frm2, "frmMagnifier_ResizeEnd", frm2, EventArgs.Empty), "OK"))
+            frmMagnify.show_file(sound)
+            CallPrivate(frmMagnify, "frmMagnifier_ResizeBegin", frmMagnify, EventArgs.Empty)
+            Assert.Empty(Answering(Sub() CallPrivate(frmMagnify, "frmMagnifier_ResizeEnd", frmMagnify, EventArgs.Empty), "OK"))
         Finally
             CloseMain(main)
         End Try
