@@ -414,12 +414,11 @@ Partial Public Class frmMain
         'open in paint or other appropriate program - depends on file association
         'process list by default opens in in Win Photos on dedicated screen
         If Not selected_lvi Is Nothing Then
-            Dim p As Process
             Try
                 ti = CType(selected_lvi.Tag, TagItem)
                 ' Process.Start on a file path opens it with the associated program. Any failure
                 ' is reported as a missing association.
-                p = Process.Start(ti.FolderName & selected_lvi.Text)
+                Process.Start(ti.FolderName & selected_lvi.Text)
             Catch ex As Exception
                 MessageBox.Show("No association set up for this type of file", "Application not found")
             End Try
@@ -515,14 +514,12 @@ Partial Public Class frmMain
             Exit Sub
         End If
         Dim lvi As ListViewItem
-        Dim itemsselected As Collection = New Collection
         Dim i As Integer
         'if multiple windows open then will need to find way of identifying which
         'one to add file to
         'check if already in bookmarks - if so, don't add again
         For i = 0 To lv1.SelectedItems.Count - 1
             lvi = lv1.SelectedItems(i)
-            itemsselected.Add(lvi.Index)
             ti = CType(lvi.Tag, TagItem)
             ' Entries are keyed by FolderName & FileName, so a file already bookmarked is skipped
             ' and bookmarks gets no duplicates.

@@ -22,7 +22,7 @@ Partial Public Class frmMain
     ''' True while the drag carries files from outside the list. It is set in DragOver, read in
     ''' DragDrop and cleared there after external files are added.
     ''' </summary>
-    Shared ext As Boolean
+    Shared external_drag As Boolean
 
     Public Shared MyAppDataFolderPath, open_file, current_devicename As String
     Public Shared current_device As Int32
@@ -102,9 +102,9 @@ Partial Public Class frmMain
 
         If e.Data.GetDataPresent(DataFormats.FileDrop) Then
             'a file drop means external files
-            ext = True
+            external_drag = True
         Else
-            ext = False
+            external_drag = False
         End If
 
         Try
@@ -112,13 +112,13 @@ Partial Public Class frmMain
             Dim DropTarget As ListViewItem = ListView1.GetItemAt(pt.X, pt.Y)
 
             'if nothing is selected
-            If DropTarget Is Nothing AndAlso ext = False Then
+            If DropTarget Is Nothing AndAlso external_drag = False Then
                 e.Effect = DragDropEffects.None
                 Exit Sub
             End If
             'otherwise, make sure the item is visible
             'and indicate the move is permissible
-            If ext = False Then
+            If external_drag = False Then
                 DropTarget.EnsureVisible()
                 'highlight the item
                 e.Effect = DragDropEffects.Move
@@ -159,7 +159,7 @@ Partial Public Class frmMain
         Dim Idx As Int32
 
 
-        If ext = False Then
+        If external_drag = False Then
             If DropTarget Is Nothing Then
                 Exit Sub
             End If
@@ -323,7 +323,7 @@ Partial Public Class frmMain
             mnuSave.Enabled = True
             mnuSaveAs.Enabled = True
             mnuExport.Enabled = True
-            ext = False
+            external_drag = False
             enable_action(True)
 
         End If
@@ -402,7 +402,7 @@ done:
 
 #Region "Saving and Loading"
 
-#Region "Transfer Button Section"
+#Region "Save and Open"
 #Region "Save Section"
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click

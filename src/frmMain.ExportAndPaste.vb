@@ -13,18 +13,14 @@ Partial Public Class frmMain
     Private Sub mnuExport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuExport.Click
 
         Dim export_form As New frmExportReport
-        Dim i As Integer
         Dim strt As String
         Dim strf As String
         Dim intCount As Integer
         Dim clash As Boolean
         Dim dir_count As Boolean
         Dim sub_clash As Boolean
-        Dim q As MsgBoxResult
-        Dim m As Object
         Dim dest_folder As String
         Dim subfolder As String
-        Dim newfolder As Boolean
         Dim lvi As ListViewItem
         ' The DoEvents call lets the wait cursor appear before the folder scans start.
         Me.Cursor = Cursors.WaitCursor
@@ -69,7 +65,6 @@ Partial Public Class frmMain
         ' files with the listed system extensions are ignored. A name without a dot yields the
         ' whole path as its "extension", so it counts as content.
         For Each strt In IO.Directory.GetFiles(strFolderName)
-            m = fso.GetFolder(strFolderName)
             clash = (Strings.Left((strt.Substring(strt.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1).ToLower), 2) <> "._") And _
                       (strt <> "") And _
                       ((strt.Substring(strt.LastIndexOf(".") + 1)).ToLower <> "db") And _
@@ -171,7 +166,7 @@ Partial Public Class frmMain
 
         End If
         If intCount > 0 Then
-            q = MessageBox.Show("       Caution! " & intCount.ToString & " of the files in the list are from the Destination folder!" & vbCrLf & _
+            MessageBox.Show("       Caution! " & intCount.ToString & " of the files in the list are from the Destination folder!" & vbCrLf & _
                                 "                                    Export will now be cancelled" & vbCrLf & vbCrLf & _
                                 "Change Destination folder in Menu > Destination > Options and try again.", _
                             "Source and destination warning!", _
@@ -219,13 +214,11 @@ Partial Public Class frmMain
         '++++++++++++++++++++++
         Dim strFileDropList As System.Collections.Specialized.StringCollection
         Dim fname As String
-        Dim intType As Integer
         Dim ext As String
         Dim cnt As Integer
         Dim i As Integer
         Dim o As Object
         Dim item As ListViewItem
-        Dim strMessage As String
         Dim lvi As ListViewItem
         Dim newcol As Collection
 

@@ -29,7 +29,7 @@ Partial Public Class frmMain
     Friend WithEvents mnuWMP As System.Windows.Forms.MenuItem
     Friend WithEvents mnuPreview As System.Windows.Forms.MenuItem
 
-#Region "File menu - global"
+#Region "Thumbnail sizes"
 
     ' set thumbs to extra large
     Private Sub mnuthmbxlge_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuthmbxlge.Click
@@ -500,8 +500,7 @@ Partial Public Class frmMain
         End If
 
         If Me.ListView1.SelectedItems.Count > 1 Then
-            Dim msg1 As String = "You have selected "
-            If MsgBoxResult.No = MessageBox.Show(msg1 & Me.ListView1.SelectedItems.Count.ToString & " images for rotation. Are you sure you want to continue?", "Rotator", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) Then
+            If MsgBoxResult.No = MessageBox.Show("You have selected " & Me.ListView1.SelectedItems.Count.ToString & " images for rotation. Are you sure you want to continue?", "Rotator", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) Then
                 Exit Sub
             End If
         End If
@@ -519,7 +518,6 @@ Partial Public Class frmMain
 
                 Case "jpg", "jpeg", "bmp", "tif"
                     Cursor = Cursors.WaitCursor
-                    Dim called_from_menu As Boolean = False
                     Dim reload As Boolean = False
 
                     ' frmRotator is a progress window. It is recreated when missing or disposed, and it
@@ -680,7 +678,7 @@ Partial Public Class frmMain
 
     End Sub
 
-#Region "About testing"
+#Region "About"
 
     Private Sub mnuAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAbout.Click
         Dim about_form As New frmAbout
@@ -706,7 +704,7 @@ Partial Public Class frmMain
 #End Region
 
 
-#Region "Background colour test"
+#Region "Background colour"
 
     Public Sub background(ByVal colour As String)
         ' set options for tidying the ListView1.
@@ -739,7 +737,7 @@ Partial Public Class frmMain
 
 #End Region
 
-#Region "Open destination check"
+#Region "Open destination"
 
     Private Sub mnuOpenDest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOpenDest.Click
         Dim dst As String = file_destination

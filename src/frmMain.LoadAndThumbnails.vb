@@ -10,7 +10,6 @@ Partial Public Class frmMain
 
         Dim s, picfolder As String
         Dim cnt, devnum, I As Integer
-        Dim file_found As Boolean
 
         ' Reloading the temporary file only redraws thumbnails. It is kept out of the recent-file
         ' list and does not become open_file.
@@ -18,15 +17,15 @@ Partial Public Class frmMain
             Me.Text = "DPF Manager - Redrawing thumbnails"
         Else
             dpf_FileList.AddFile(filename)
-            Me.open_file = filename
+            open_file = filename
             Me.Text = "DPF Manager - Loading File(s)"
         End If
         ' Bookmarks are cleared with the list they belong to: not when the user then chooses to
         ' add to the current list.
-        If ListView1.Items.Count = 0 Or Me.new_file = True Then Me.bookmarks.Clear()
+        If ListView1.Items.Count = 0 Or new_file = True Then Me.bookmarks.Clear()
         If ListView1.Items.Count > 0 Then ' we have an existing list
             ' When new_file is set, the current list is replaced without asking.
-            If Me.new_file = False Then 'load file(s) into current list
+            If new_file = False Then 'load file(s) into current list
                 Dim response As MsgBoxResult = MessageBox.Show("Add to the current list?", "What do you want to do?", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
                 If response = Windows.Forms.DialogResult.No Then
                     Call clear_list()
@@ -34,27 +33,27 @@ Partial Public Class frmMain
                     ' Disposed, not closed, so bookmarks_visible is kept and the new window is shown below.
                     frmBkMks.Dispose()
                     frmBkMks = New frmBookmarks
-                    Me.image_to_show = 0
-                    Me.list_changed = False
-                    Me.open_file = filename
+                    image_to_show = 0
+                    list_changed = False
+                    open_file = filename
                     Call background("green")
                 Else ' show first newly added image
                     ' This is read before any new items are added. With 5 existing items, index 5
                     ' is the first new picture.
-                    Me.image_to_show = Me.ListView1.Items.Count
-                    Me.list_changed = True
+                    image_to_show = Me.ListView1.Items.Count
+                    list_changed = True
                     Call background("red")
                 End If
             Else ' clear current list and load dpf file
                 Me.clear_list()
-                Me.open_file = filename
-                Me.image_to_show = 0
-                Me.list_changed = False
+                open_file = filename
+                image_to_show = 0
+                list_changed = False
                 Call background("green")
             End If
         Else  'no existing list
             If filename <> MyAppDataFolderPath & IO.Path.DirectorySeparatorChar & "tmp.tmp" Then
-                Me.open_file = filename
+                open_file = filename
                 Call background("green")
             End If
         End If
@@ -77,7 +76,7 @@ Partial Public Class frmMain
 
             s = s.Substring(s.IndexOf(",") + 1)
 
-            If s <> Me.current_devicename Then
+            If s <> current_devicename Then
 
                 ' A comma in what remains marks the older "width,height" form, e.g. "800,600". A
                 ' device name that contains a comma would therefore be read as the old format.
@@ -93,7 +92,7 @@ Partial Public Class frmMain
 
                 Else
                     Dim response As MsgBoxResult = MessageBox.Show("This file was saved with the " & s & " type device." & vbCrLf _
-                                    & "The current device is " & Me.current_devicename & "." & vbCrLf _
+                                    & "The current device is " & current_devicename & "." & vbCrLf _
                                     & "Do you wish to change the current device to " & s & "?", "Different device names detected", MessageBoxButtons.YesNo)
                     If response = Windows.Forms.DialogResult.Yes Then
                         Call load_new_device(devnum, s)
@@ -102,8 +101,8 @@ Partial Public Class frmMain
             End If
             btnOpen.Enabled = False
             ProgressBar1.Maximum = (cnt + 1)
-            Me.missing_file_count = 0
-            Me.unsupported_file_count = 0
+            missing_file_count = 0
+            unsupported_file_count = 0
 
             Do While EOF(1) <> True
                 picfolder = LineInput(1)
@@ -123,10 +122,8 @@ Partial Public Class frmMain
 
                     add_file(picfolder)
 
-                    file_found = True
-
                 Else
-                    Me.missing_file_count += 1
+                    missing_file_count += 1
                 End If
                 If changing_thumbnails = False Then Me.lblCount.Text = ListView1.Items.Count
             Loop
@@ -144,9 +141,9 @@ Partial Public Class frmMain
         End If
         ' When nothing is missing or unsupported, none of these branches runs and the background
         ' set above is kept.
-        If Me.missing_file_count > 0 And Me.unsupported_file_count = 0 Then
+        If missing_file_count > 0 And unsupported_file_count = 0 Then
 
-            Dim response As MsgBoxResult = MessageBox.Show("There are " & Me.missing_file_count.ToString & " missing files, do you want to launch the DPF File Fixer?", "Problems with items in DPF file", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
+            Dim response As MsgBoxResult = MessageBox.Show("There are " & missing_file_count.ToString & " missing files, do you want to launch the DPF File Fixer?", "Problems with items in DPF file", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
             If response = Windows.Forms.DialogResult.Yes Then
                 Call fire_up_fixer(filename)
             End If
@@ -154,9 +151,9 @@ Partial Public Class frmMain
             success = True
 
             Call background("red")
-        ElseIf Me.missing_file_count > 0 And Me.unsupported_file_count > 0 Then
+        ElseIf missing_file_count > 0 And unsupported_file_count > 0 Then
 
-            Dim response As MsgBoxResult = MessageBox.Show("There are " & Me.missing_file_count.ToString & " missing  and " & Me.unsupported_file_count.ToString & " unsupported files, do you want to launch the DPF File Fixer?", "Problems with items in DPF file", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
+            Dim response As MsgBoxResult = MessageBox.Show("There are " & missing_file_count.ToString & " missing  and " & unsupported_file_count.ToString & " unsupported files, do you want to launch the DPF File Fixer?", "Problems with items in DPF file", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
             If response = Windows.Forms.DialogResult.Yes Then
                 Call fire_up_fixer(filename)
             End If
@@ -164,8 +161,8 @@ Partial Public Class frmMain
 
             Call background("red")
 
-        ElseIf unsupported_file_count > 0 And Me.missing_file_count = 0 Then
-            Dim response As MsgBoxResult = MessageBox.Show("There are " & Me.unsupported_file_count.ToString & " unsupported files, do you want to change the supported file types?", "Problems with items in DPF file", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
+        ElseIf unsupported_file_count > 0 And missing_file_count = 0 Then
+            Dim response As MsgBoxResult = MessageBox.Show("There are " & unsupported_file_count.ToString & " unsupported files, do you want to change the supported file types?", "Problems with items in DPF file", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
             If response = Windows.Forms.DialogResult.Yes Then
                 Dim frmOptions As New Form5
                 frmOptions.Show()
@@ -239,7 +236,7 @@ Partial Public Class frmMain
 
             s = s.Substring(s.IndexOf(",") + 1)
 
-            If s <> Me.current_devicename Then
+            If s <> current_devicename Then
 
                 If s.IndexOf(",") > 0 Then
 
@@ -254,7 +251,7 @@ Partial Public Class frmMain
 
                 Else
                     Dim response As MsgBoxResult = MessageBox.Show("This file was saved with the " & s & " type device." & vbCrLf _
-                                    & "The current device is " & Me.current_devicename & "." & vbCrLf _
+                                    & "The current device is " & current_devicename & "." & vbCrLf _
                                     & "Do you wish to change the current device to " & s & "?", "Different device names detected", MessageBoxButtons.YesNo)
                     If response = Windows.Forms.DialogResult.Yes Then
                         Call load_new_device(devnum, s)
@@ -263,8 +260,8 @@ Partial Public Class frmMain
             End If
 
             ProgressBar1.Maximum = (cnt + 1)
-            Me.missing_file_count = 0
-            Me.unsupported_file_count = 0
+            missing_file_count = 0
+            unsupported_file_count = 0
 
             Do While EOF(1) <> True
                 picfolder = LineInput(1)
@@ -282,7 +279,7 @@ Partial Public Class frmMain
                     file_found = True
 
                 Else
-                    Me.missing_file_count += 1
+                    missing_file_count += 1
                 End If
                 If changing_thumbnails = False Then Me.lblCount.Text = ListView1.Items.Count
             Loop
@@ -292,22 +289,22 @@ Partial Public Class frmMain
         End Try
 
         If missing_file_count > 0 And unsupported_file_count = 0 Then
-            Dim response As MsgBoxResult = MessageBox.Show("There are " & Me.missing_file_count.ToString & " missing files, do you want to launch the DPF File Fixer?", "Problems with items in DPF file", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
+            Dim response As MsgBoxResult = MessageBox.Show("There are " & missing_file_count.ToString & " missing files, do you want to launch the DPF File Fixer?", "Problems with items in DPF file", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
             If response = Windows.Forms.DialogResult.Yes Then Call fire_up_fixer(filename)
             success = True
 
             Call background("red")
 
-        ElseIf Me.missing_file_count > 0 And Me.unsupported_file_count > 0 Then
+        ElseIf missing_file_count > 0 And unsupported_file_count > 0 Then
 
-            Dim response As MsgBoxResult = MessageBox.Show("There are " & Me.missing_file_count.ToString & " missing  and " & Me.unsupported_file_count.ToString & " unsupported files, do you want to launch the DPF File Fixer?", "Problems with items in DPF file", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
+            Dim response As MsgBoxResult = MessageBox.Show("There are " & missing_file_count.ToString & " missing  and " & unsupported_file_count.ToString & " unsupported files, do you want to launch the DPF File Fixer?", "Problems with items in DPF file", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
             If response = Windows.Forms.DialogResult.Yes Then Call fire_up_fixer(filename)
             success = True
 
             Call background("red")
  
-        ElseIf unsupported_file_count > 0 And Me.missing_file_count = 0 Then
-            Dim response As MsgBoxResult = MessageBox.Show("There are " & Me.unsupported_file_count.ToString & " unsupported files, do you want to change the supported file types?", "Problems with items in DPF file", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
+        ElseIf unsupported_file_count > 0 And missing_file_count = 0 Then
+            Dim response As MsgBoxResult = MessageBox.Show("There are " & unsupported_file_count.ToString & " unsupported files, do you want to change the supported file types?", "Problems with items in DPF file", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
             If response = Windows.Forms.DialogResult.Yes Then
                 Dim frmOptions As New Form5
                 frmOptions.Show()
@@ -337,7 +334,7 @@ Partial Public Class frmMain
         mnuClear.Enabled = True
         mnuSave.Enabled = True
         mnuSaveAs.Enabled = True
-        ext = False
+        external_drag = False
         ProgressBar1.Value = 0
         lblCount.Text = ListView1.Items.Count
         If ListView1.Items.Count > 0 Then Call enable_action(True)
