@@ -34,8 +34,6 @@ Public Class ImageFile
         Dim width As Integer = originalImage.Width
         Dim height As Integer = originalImage.Height
         Dim aspectRatio = width / height
-        Dim intwid As Integer
-        Dim intheig As Integer
         Dim intNewWidth As Integer
         Dim intNewHeight As Integer
         Dim aspectRatio_new As Double
@@ -43,7 +41,7 @@ Public Class ImageFile
         Dim LetterBoxImage As Bitmap
         Dim image_file_list As New List(Of String)
         Dim grPhoto As Graphics
-        Dim Old_Date_as_String As String
+        Dim Date_Taken_as_String As String
         Dim object_enc As System.Text.Encoding
 
         Filename = strFullFilename.Substring(strFullFilename.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
@@ -54,8 +52,6 @@ Public Class ImageFile
 
         ' Get new height/width
         ' (centered around same aspect ratio
-        intwid = intWidth
-        intheig = intHeight
 
         ' With this size option the passed width and height are ignored, and the first screen in
         ' Screen.AllScreens sets the target size.
@@ -67,25 +63,24 @@ Public Class ImageFile
             screens = Screen.AllScreens
 
             bounds = screens(0).Bounds
-            intwid = bounds.Width
-            bounds = screens(0).Bounds
-            intheig = bounds.Height
+            intWidth = bounds.Width
+            intHeight = bounds.Height
 
         End If
 
-        aspectRatio_new = intwid / intheig
+        aspectRatio_new = intWidth / intHeight
 
         ' Fits inside the target while keeping the aspect ratio. Example: 4000x3000 into 800x480
         ' gives 640x480, with an Xoffset of 80 on each side.
         If (aspectRatio < aspectRatio_new) Then
-            intNewHeight = intheig
-            intNewWidth = width * intheig / height
-            Xoffset = (intwid - intNewWidth) / 2
+            intNewHeight = intHeight
+            intNewWidth = width * intHeight / height
+            Xoffset = (intWidth - intNewWidth) / 2
             Yoffset = 0
         Else
-            intNewWidth = intwid
-            intNewHeight = height * intwid / width
-            Yoffset = (intheig - intNewHeight) / 2
+            intNewWidth = intWidth
+            intNewHeight = height * intWidth / width
+            Yoffset = (intHeight - intNewHeight) / 2
             Xoffset = 0
         End If
 
@@ -93,7 +88,7 @@ Public Class ImageFile
 
         resizedImage = New Bitmap(intNewWidth, intNewHeight)
 
-        LetterBoxImage = New Bitmap(intwid, intheig)
+        LetterBoxImage = New Bitmap(intWidth, intHeight)
 
         ' Create new Graphics area and draw image
         grPhoto = Graphics.FromImage(resizedImage)
@@ -127,7 +122,7 @@ Public Class ImageFile
 
             ' The EXIF date form, written with the invariant culture so that no culture's
             ' separators or calendar change it.
-            Old_Date_as_String = Now.ToString("yyyy:MM:dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture)
+            Date_Taken_as_String = Now.ToString("yyyy:MM:dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture)
 
             property36867 = Nothing
 
@@ -144,18 +139,18 @@ Public Class ImageFile
                     ' Fallback source for the two property items when the photo lacks them. Their
                     ' values are overwritten below, so only the item shells are needed.
                     Dim fs1 As New System.IO.FileStream(Application.StartupPath & IO.Path.DirectorySeparatorChar & "dummy_image.jpg", IO.FileMode.OpenOrCreate, IO.FileAccess.Read)
-                    Dim strw As Integer = fs1.Length
-                    Dim bt(strw) As Byte
+                    Dim length As Integer = fs1.Length
+                    Dim bytes(length) As Byte
                     Dim Img As Image = Nothing
 
                     Try
 
-                        Call fs1.Read(bt, 0, (strw))
+                        Call fs1.Read(bytes, 0, (length))
 
-                        Dim n As New MemoryStream
-                        n.Write(bt, 0, bt.Length)
+                        Dim dummy_stream As New MemoryStream
+                        dummy_stream.Write(bytes, 0, bytes.Length)
 
-                        Img = Image.FromStream(n)
+                        Img = Image.FromStream(dummy_stream)
                         property36867 = Img.GetPropertyItem(36867)
                         property36868 = Img.GetPropertyItem(36868)
 
@@ -185,7 +180,7 @@ Public Class ImageFile
             End Try
 
             If property36867 IsNot Nothing And property36868 IsNot Nothing Then
-                property36867.Value = object_enc.GetBytes(Old_Date_as_String)
+                property36867.Value = object_enc.GetBytes(Date_Taken_as_String)
 
                 ' Written to the original rather than the output, so the copy loop below carries
                 ' the new dates along with the rest of the metadata.
@@ -194,7 +189,7 @@ Public Class ImageFile
                 Try
                     originalImage.SetPropertyItem(property36867)
 
-                    property36868.Value = object_enc.GetBytes(Old_Date_as_String) 'timestamp
+                    property36868.Value = object_enc.GetBytes(Date_Taken_as_String) 'timestamp
 
                     originalImage.SetPropertyItem(property36868)
                 Catch ex As NotSupportedException
@@ -206,10 +201,10 @@ Public Class ImageFile
 
         ' The scaled bitmap starts with no metadata, so this copy must come after the date
         ' stamping.
-        Dim PpropertyItemList = originalImage.PropertyItems
+        Dim propertyItemList = originalImage.PropertyItems
         ' Where the graphics library can't write properties, the picture is saved without them.
         Try
-            For Each propertyItem In PpropertyItemList
+            For Each propertyItem In propertyItemList
                 LetterBoxImage.SetPropertyItem(propertyItem)
             Next
         Catch ex As NotSupportedException
@@ -278,13 +273,13 @@ Public Class ImageFile
 
                             ' Strips everything up to the first underscore, so "000003_beach.jpg"
                             ' becomes "beach.jpg". A name without an underscore is kept whole.
-                            Dim Filen_with_no_prefix_in_list As String = Right(image_file_list.Item(k), Len(image_file_list.Item(k)) - (image_file_list.Item(k).IndexOf("_") + 1))
+                            Dim Filename_with_no_prefix As String = Right(image_file_list.Item(k), Len(image_file_list.Item(k)) - (image_file_list.Item(k).IndexOf("_") + 1))
 
                             ' The picture already exists under some prefix, so nothing is saved
                             ' unless the starting prefix number is 1. The comparison is
                             ' case-sensitive against the original file name, not the lowercased
                             ' one.
-                            If Filename = Filen_with_no_prefix_in_list And Dest_Prefix_number <> 1 Then
+                            If Filename = Filename_with_no_prefix And Dest_Prefix_number <> 1 Then
                                 Dup_Found = True
 
                                 GoTo do_not_save
@@ -305,21 +300,21 @@ Public Class ImageFile
                                 GoTo save_file
 
                             ElseIf Found_Prefix_Number > Target_Prefix_number Then
-                                Remebered_index = i - 1
+                                Remembered_index = i - 1
                                 frmExportReport.intcount = Target_Prefix_number
 
                                 GoTo save_file
 
                             Else
                                 Target_Prefix_number = Found_Prefix_Number + 1 ' sometimes return same number of files remaining - always increment to next number
-                                Remebered_index = i + 1
+                                Remembered_index = i + 1
                                 GoTo save_file
                             End If
                         End If
 
                     End If
 
-                    Remebered_index = i + 1
+                    Remembered_index = i + 1
 
                 Next
 
@@ -352,7 +347,7 @@ do_not_save:
 
     End Sub
 
-    Public Shared Remebered_index As Integer
+    Public Shared Remembered_index As Integer
     Public Shared Target_Prefix_number As Integer
     Public Shared Dest_Prefix_number As Integer
     Public Shared Found_Prefix_Number As Integer
