@@ -42,7 +42,7 @@ Public Class Form5
     Shared exp_size_index As Integer
     Shared dest_size_index As Integer
     Shared dest_size As Integer
-    shared use_prefix As Boolean
+    Shared use_prefix As Boolean
     Shared use_borders As Boolean = True
     Shared use_system_date As Boolean = True
     Shared file_destination As String
@@ -51,7 +51,7 @@ Public Class Form5
     Shared checkstring As String
     Shared old_device As Integer
     Shared batch_size As Integer
-    shared use_batch As Boolean
+    Shared use_batch As Boolean
     Public Device_Delete As Boolean = False
     Shared Screens() As Screen = Screen.AllScreens
     ''' <summary>
@@ -64,7 +64,7 @@ Public Class Form5
     ''' not save or switch devices.
     ''' </summary>
     Shared loaded As Boolean = False
-    shared deviceStrings As New Collection
+    Shared deviceStrings As New Collection
     ''' <summary>
     ''' Indices 0 to 24, one for each of the 25 devices btnNew allows; load_all_devices fills one
     ''' slot per stored device.
@@ -154,7 +154,7 @@ Public Class Form5
             use_prefix = False
             nudPrefix.Enabled = False
             txtPrefix.Enabled = False
-            lblPrefix.enabled = False
+            lblPrefix.Enabled = False
             lblprefixnote1.Enabled = False
             lblprefixnote2.Enabled = False
             chkPrefix.Checked = False
@@ -201,7 +201,7 @@ Public Class Form5
     Private Sub cbxSize_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbxSize.SelectedIndexChanged
         ' Case numbers follow the order of the items added in Form5_Load, so the two lists must
         ' change together.
-        Exp_size_Index = cbxSize.SelectedIndex
+        exp_size_index = cbxSize.SelectedIndex
         unit_size_change = True
         Select Case cbxSize.SelectedIndex
             ' Calculate new sizes
@@ -322,8 +322,7 @@ Public Class Form5
 
     Private Sub btnChange_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnChange.Click
         If FolderBrowserDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
-            Dim path As String = FolderBrowserDialog1.SelectedPath
-            file_destination = path
+            file_destination = FolderBrowserDialog1.SelectedPath
             TextBox1.Text = file_destination
             btnOK.Focus()
         Else
@@ -432,7 +431,7 @@ Public Class Form5
         If Microsoft.VisualBasic.Right(file_extensions, 1) <> "*" Then
             Dim s As String
             Dim index As Integer
-            Dim k2 As Integer
+            Dim incompatible As Integer
             For k = 0 To frmMain.lv1.Items.Count - 1
                 Dim item As ListViewItem = frmMain.lv1.Items(k)
                 Dim p_item As TagItem = CType(item.Tag, TagItem)
@@ -442,10 +441,10 @@ Public Class Form5
                 ' extension.
                 index = file_extensions.LastIndexOf(s)
                 If index < 0 Then
-                    k2 = k2 + 1
+                    incompatible = incompatible + 1
                 End If
             Next
-            If k2 > 0 Then
+            If incompatible > 0 Then
                 MessageBox.Show("Caution - your list already contains files which are incompatible with your selection", "Possible file incompatibilities detected!!!", MessageBoxButtons.OK, MessageBoxIcon.Warning)
 
             End If
@@ -459,7 +458,6 @@ Public Class Form5
         Dim item As String
         Dim ext As String
         Dim extension As String
-        Dim ext2 As String
         If file_extensions = "ixmelix*.*" Then
             [override] = True
         End If
@@ -505,8 +503,7 @@ Public Class Form5
                     CheckedListBox1.SetItemChecked(k, False)
                 Next
                 CheckedListBox1.SetItemChecked((CheckedListBox1.Items.Count - 1), True)
-                Dim k2 As Integer = CheckedListBox1.Items.Count - 1
-                checkstring = k2.ToString & ","
+                checkstring = (CheckedListBox1.Items.Count - 1).ToString & ","
             End If
         Else
             ' "," stands for nothing checked; load_device and process_checkstring treat it as
@@ -526,51 +523,51 @@ Public Class Form5
 
     Private Sub cbxDest_Size_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbxDest_Size.SelectedIndexChanged
         dest_size_index = cbxDest_Size.SelectedIndex
-        Select Case cbxdest_size.SelectedIndex
+        Select Case cbxDest_Size.SelectedIndex
             Case 0
-                Dest_Size = 0
+                dest_size = 0
             Case 1
                 ' These sizes are in kB at 1024 per step, so 10240 is 10 Mb and 1048576 is 1 Gb.
-                Dest_Size = 10240
+                dest_size = 10240
             Case 2
-                Dest_Size = 32768
+                dest_size = 32768
             Case 3
-                Dest_Size = 65536
+                dest_size = 65536
             Case 4
-                Dest_Size = 131072
+                dest_size = 131072
             Case 5
-                Dest_Size = 262144
+                dest_size = 262144
             Case 6
-                Dest_Size = 524288
+                dest_size = 524288
             Case 7
-                Dest_Size = 1048576
+                dest_size = 1048576
             Case 8
-                Dest_Size = 2097152
+                dest_size = 2097152
             Case 9
-                Dest_Size = 4194304
+                dest_size = 4194304
             Case 10
-                Dest_Size = 8388608
+                dest_size = 8388608
             Case 11
-                Dest_Size = 16777216
+                dest_size = 16777216
             Case 12
-                Dest_Size = 33554432
+                dest_size = 33554432
             Case 13
-                Dest_Size = 67108864
+                dest_size = 67108864
         End Select
     End Sub
     Private Sub chkPrefix_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkPrefix.CheckedChanged
         'prefix change control
         If chkPrefix.Checked = True Then
-            USE_prefix = True
+            use_prefix = True
             nudPrefix.Enabled = True
             txtPrefix.Enabled = True
-            ChkPrefix.Enabled = True
+            chkPrefix.Enabled = True
             lblPrefix.Enabled = True
             lblprefixnote1.Enabled = True
             lblprefixnote2.Enabled = True
         Else
-            USE_prefix = False
-            nudprefix.Enabled = False
+            use_prefix = False
+            nudPrefix.Enabled = False
             txtPrefix.Enabled = False
             lblPrefix.Enabled = False
             lblprefixnote1.Enabled = False
@@ -716,10 +713,10 @@ Public Class Form5
         ' updates the checklist box string for each device (file destination types)
         ' removes the checklist string for all devices if particular file destination deleted and closes up the gap in the numbering
         ' increments the checklist string numbers if a new item is added in the middle of the list
-        Dim no_devices As Integer = Integer.Parse(ConfigOpt.GetOption("no_devices")) - 1
+        Dim last_device As Integer = Integer.Parse(ConfigOpt.GetOption("no_devices")) - 1
         Dim devicestring As String
         loaded = False
-        For k As Integer = 0 To no_devices
+        For k As Integer = 0 To last_device
             devicestring = ConfigOpt.GetOption("device" & k)
             Dim newstring As String = ""
             ' This drops the first ten %-delimited fields. The field that follows, the check
@@ -761,7 +758,6 @@ Public Class Form5
         Dim total_size As Integer
         Dim message As String
         Dim my_percent As Integer
-        Dim frmXX As New frmMain
         Dim filetype As String
             If frmMain.lv1.Items.Count = 0 Then
                 Return
@@ -861,11 +857,11 @@ Public Class Form5
         If chkBatch.Checked Then
             nudBatch.Enabled = True
             use_batch = True
-            lblbatch.Enabled = True
+            lblBatch.Enabled = True
         Else
             nudBatch.Enabled = False
             use_batch = False
-            lblbatch.Enabled = False
+            lblBatch.Enabled = False
         End If
     End Sub
 
@@ -1054,7 +1050,7 @@ Public Class Form5
         ' the last, is followed by "%". load_all_devices, check_for_change and update_checkstrings
         ' depend on this exact order. A name or field that contains "%" shifts every later field
         ' when read back.
-        Dim deviceString As String = devices(device_id).name & "%" _
+        Dim devicestring As String = devices(device_id).name & "%" _
         & devices(device_id).exp_size.ToString & "%" _
         & devices(device_id).width.ToString & "%" _
         & devices(device_id).height.ToString & "%" _
@@ -1070,7 +1066,7 @@ Public Class Form5
           & devices(device_id).dest_size_index.ToString & "%" _
           & devices(device_id).dest_size.ToString & "%" _
           & devices(device_id).unit_size.ToString & "%"
-        ConfigOpt.SetOption(("device" & device_id), devicestring.ToString)
+        ConfigOpt.SetOption("device" & device_id, devicestring)
     End Sub
     Private Sub btnNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNew.Click
         ' Form13 is modal. The chosen name comes back through its devicename event, handled in
@@ -1105,31 +1101,30 @@ Public Class Form5
     Private Sub frmDevice_devicename(ByVal name As String) Handles frmDevice.devicename
         ' 99 means no stored device has this name. Matching is exact and case-sensitive, and with
         ' duplicates the last match wins.
-        Dim station As Integer = 99
-        Dim arraystring As String
-        Dim available As Integer = Integer.Parse(ConfigOpt.GetOption("no_devices"))
-        Dim no_devices As Integer = available - 1
-        Dim stationname As String
-        For k = 0 To no_devices
-            arraystring = ConfigOpt.GetOption("device" & k)
-            stationname = Microsoft.VisualBasic.Left(arraystring, arraystring.IndexOf("%"))
-            If stationname = name Then
-                station = k
+        Dim device_no As Integer = 99
+        Dim devicestring As String
+        Dim last_device As Integer = Integer.Parse(ConfigOpt.GetOption("no_devices")) - 1
+        Dim stored_name As String
+        For k = 0 To last_device
+            devicestring = ConfigOpt.GetOption("device" & k)
+            stored_name = Microsoft.VisualBasic.Left(devicestring, devicestring.IndexOf("%"))
+            If stored_name = name Then
+                device_no = k
             End If
         Next
         ' A new name is appended at index no_devices and the stored count is raised. An existing
         ' name has its slot overwritten with the current settings.
-        If station = 99 Then
-            station = CInt(ConfigOpt.GetOption("no_devices"))
+        If device_no = 99 Then
+            device_no = CInt(ConfigOpt.GetOption("no_devices"))
             cbxDevice.Items.Add(name)
-            ConfigOpt.SetOption("no_devices", (station + 1).ToString)
+            ConfigOpt.SetOption("no_devices", (device_no + 1).ToString)
         End If
-        devices(station).name = name
-        save_device(station)
-        current_device = station
+        devices(device_no).name = name
+        save_device(device_no)
+        current_device = device_no
         ' current_device is set first, so the cbxDevice handler compares against the device just
         ' saved and does not prompt before reloading it.
-        cbxDevice.SelectedIndex = station
+        cbxDevice.SelectedIndex = device_no
     End Sub
     Private Sub cbxDevice_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbxDevice.SelectedIndexChanged
         If loaded = True Then
@@ -1259,9 +1254,9 @@ Public Class Form5
 
     End Sub
     Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click
-        Dim station As Integer = cbxDevice.SelectedIndex
+        Dim device_no As Integer = cbxDevice.SelectedIndex
         Dim answer As MsgBoxResult = MessageBox.Show(("Do you want to Delete the selected Device - " _
-                & cbxDevice.Items(station) & "?"), "Device Deletion", _
+                & cbxDevice.Items(device_no) & "?"), "Device Deletion", _
                 MessageBoxButtons.YesNo, MessageBoxIcon.Question)
         If answer = MsgBoxResult.Yes Then
             ' The device list is reloaded first so deviceStrings matches what is stored before an
@@ -1269,17 +1264,17 @@ Public Class Form5
             load_all_devices()
             ' deviceStrings is a VB Collection and its indices start at 1, so the combo index is
             ' shifted by one.
-            deviceStrings.Remove(station + 1)
+            deviceStrings.Remove(device_no + 1)
             no_devices = no_devices - 1
             ConfigOpt.SetOption("no_devices", no_devices)
             Dim newindex As Integer = cbxDevice.SelectedIndex
             ' current_device is taken from the configuration, the device last confirmed with OK,
             ' not the one shown in the combo. Deleting it makes Default current; a later one moves up.
             current_device = Integer.Parse(ConfigOpt.GetOption("current_device"))
-            If current_device = station Then
+            If current_device = device_no Then
                 current_device = 0
                 ConfigOpt.SetOption("current_devicename", devices(0).name)
-            ElseIf current_device > station Then
+            ElseIf current_device > device_no Then
                 current_device -= 1
             End If
             ConfigOpt.SetOption("current_device", current_device)
