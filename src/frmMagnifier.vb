@@ -76,9 +76,8 @@ Public Class frmMagnifier
 
         ' Load file into the magnifier window
 
-        Dim d0, h0 As Integer
-        d0 = My.Computer.Screen.WorkingArea.Width
-        h0 = My.Computer.Screen.WorkingArea.Height
+        Dim screen_width As Integer
+        screen_width = My.Computer.Screen.WorkingArea.Width
 
         Me.Text = filename
         display_file = filename
@@ -186,11 +185,11 @@ Public Class frmMagnifier
                 ' Width follows height at the image's ratio. Integer assignment rounds, so a 400
                 ' px window with an 800x600 image gives 400*800/600 = 533.33, stored as 533.
                 x0 = y0 * my_image.Width / my_image.Height
-                ' Keeps the right edge inside the working area with a few pixels to spare. With d0
-                ' = 1920, X = 1500 and x0 = 533, the width becomes 415 and the height 415*600/800
-                ' = 311.
-                If x0 + Me.Location.X + 4 > d0 Then
-                    x0 = d0 - Me.Location.X - 5
+                ' Keeps the right edge inside the working area with a few pixels to spare. With
+                ' screen_width = 1920, X = 1500 and x0 = 533, the width becomes 415 and the height
+                ' 415*600/800 = 311.
+                If x0 + Me.Location.X + 4 > screen_width Then
+                    x0 = screen_width - Me.Location.X - 5
                     y0 = x0 * my_image.Height / my_image.Width
                     Me.Size = New Size(x0, y0)
                 Else
@@ -273,13 +272,13 @@ Public Class frmMagnifier
                 Exit Sub
         End Select
 
-        Dim box_ht, old_width, new_width, new_height As Integer
+        Dim box_ht, box_wd, new_width, new_height As Integer
         Dim myimage As Image
 
 
         Dim x_size, y_size As Integer
         box_ht = Me.Size.Height
-        old_width = Me.Size.Width
+        box_wd = Me.Size.Width
         new_width = Me.Size.Width
         new_height = Me.Size.Height
         x_size = My.Computer.Screen.WorkingArea.Width
@@ -303,7 +302,7 @@ Public Class frmMagnifier
         ' Comparing with the size saved at ResizeBegin shows which edge moved. If both moved, the
         ' width pass runs first and the height pass then works on its result.
         If Mag_Old_Ht <> box_ht Then ht_changed = True
-        If Mag_Old_Wd <> old_width Then wd_changed = True
+        If Mag_Old_Wd <> box_wd Then wd_changed = True
 
         new_width = new_height * aspect_ratio
 
@@ -363,7 +362,7 @@ Public Class frmMagnifier
 
         Try
             ' This process is not kept in myprocess, so closing the form leaves it running.
-            Dim viewer_process As System.Diagnostics.Process = System.Diagnostics.Process.Start(display_file)
+            System.Diagnostics.Process.Start(display_file)
         Catch ex As Exception
             MessageBox.Show("No association set up for this type of file", _
             "Application not found")

@@ -784,7 +784,7 @@ Partial Class frmMain
         Me.Controls.Add(Me.btnResetView)
         Me.Controls.Add(Me.lblPercent)
         Me.DoubleBuffered = True
-        Me.Font = New System.Drawing.Font("Arial", CType(small, Single), System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Font = New System.Drawing.Font("Arial", small, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Location = New System.Drawing.Point(5, 5)
         Me.MaximizeBox = False

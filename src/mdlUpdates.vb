@@ -8,14 +8,7 @@ Module mdlUpdates
         Dim x As Integer
         Dim no_of_devices As Integer = Integer.Parse(ConfigOpt.GetOption("no_devices"))
         Dim store As String
-        Dim array As String()
-        Dim DeviceList As New Collection
-        DeviceList.Clear()
-        For x = 0 To no_of_devices - 1
-            store = ConfigOpt.GetOption("device" & x)
-            DeviceList.Add(store)
-        Next
-
+        Dim fields As String()
         For x = 0 To no_of_devices - 1
             ' Grows the array one slot ahead of the entry being parsed.
             ReDim Preserve devices(x + 1)
@@ -61,7 +54,7 @@ Module mdlUpdates
 
             ' Uses the same field order and trailing "%" as make_config_file, so the rewritten
             ' entry can be parsed again.
-            array = {devices(x).name, "%", devices(x).exp_size.ToString, "%", _
+            fields = {devices(x).name, "%", devices(x).exp_size.ToString, "%", _
             devices(x).width.ToString, "%", devices(x).height.ToString, "%", _
             devices(x).use_borders.ToString, "%", devices(x).use_system_date.ToString, "%", _
             devices(x).use_batches.ToString, "%", devices(x).batch_size.ToString, "%", devices(x).file_extensions, "%", _
@@ -69,8 +62,8 @@ Module mdlUpdates
             devices(x).delete_subfolder.ToString, "%", devices(x).delete_files.ToString, "%", _
             devices(x).dest_size_index.ToString, "%", devices(x).dest_size.ToString, "%", devices(x).unit_size.ToString, "%"}
 
-            store = String.Concat(array)
-            ConfigOpt.SetOption("device" & x, store.ToString)
+            store = String.Concat(fields)
+            ConfigOpt.SetOption("device" & x, store)
         Next
     End Sub
 

@@ -12,11 +12,11 @@ Module modMain
 
         Dim mainform As New frmMain
 
-        For Each Sstring As String In Args
+        For Each arg As String In Args
             no_in_files = no_in_files + 1
             ' Arguments past the fiftieth are dropped after one warning.
             If no_in_files > 50 Then no_in_files = no_in_files - 1 : MessageBox.Show("Can only process 50 import files at once", "File limit reached!", MessageBoxButtons.OK, MessageBoxIcon.Exclamation) : Exit For
-            in_file(no_in_files) = Sstring
+            in_file(no_in_files) = arg
 
         Next
 

@@ -27,9 +27,10 @@ Module modMakeConfig
     ''' copied into the current settings, and window defaults.
     ''' </summary>
     Public Sub make_config_file()
-        ' Index of the last built-in profile. The count stored below is define + 1, which is 9.
-        Const define As Integer = 8
-        ' Eleven slots, of which only 0 to define are filled and written.
+        ' Index of the last built-in profile. The count stored below is last_default_device + 1,
+        ' which is 9.
+        Const last_default_device As Integer = 8
+        ' Eleven slots, of which only 0 to last_default_device are filled and written.
         Dim devices(10) As device_props
         Dim store As String
         Dim x As Integer
@@ -39,7 +40,7 @@ Module modMakeConfig
 
         ' Readers loop 0 To no_devices - 1, so this count must match the number of "device"
         ' entries written below.
-        ConfigOpt.SetOption("no_devices", CStr(define + 1))
+        ConfigOpt.SetOption("no_devices", CStr(last_default_device + 1))
 
         ConfigOpt.SetOption("used_before", "Yes")
 
@@ -214,7 +215,7 @@ Module modMakeConfig
         devices(8).dest_size = 0
         devices(8).unit_size = 55
 
-        For x = 0 To define
+        For x = 0 To last_default_device
 
             ' Every field ends with "%", so no field value may contain "%". The field order must
             ' match the parser in Update163.
@@ -225,7 +226,7 @@ Module modMakeConfig
             devices(x).filterstring, "%", devices(x).checkstring, "%", _
             devices(x).delete_subfolder.ToString, "%", devices(x).delete_files.ToString, "%", _
             devices(x).dest_size_index.ToString, "%", devices(x).dest_size.ToString, "%", devices(x).unit_size.ToString, "%")
-            ConfigOpt.SetOption("device" & x, store.ToString)
+            ConfigOpt.SetOption("device" & x, store)
 
         Next
 
