@@ -13,11 +13,11 @@ Partial Public Class frmMain
     Private Sub mnuExport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuExport.Click
 
         Dim export_form As New frmExportReport
-        Dim strt As String
-        Dim strf As String
-        Dim intCount As Integer
+        Dim foundFile As String
+        Dim foundDir As String
+        Dim clash_count As Integer
         Dim clash As Boolean
-        Dim dir_count As Boolean
+        Dim has_content As Boolean
         Dim sub_clash As Boolean
         Dim dest_folder As String
         Dim subfolder As String
@@ -64,26 +64,26 @@ Partial Public Class frmMain
         ' Decides whether the destination already holds content. Names starting with "._" and
         ' files with the listed system extensions are ignored. A name without a dot yields the
         ' whole path as its "extension", so it counts as content.
-        For Each strt In IO.Directory.GetFiles(strFolderName)
-            clash = (Strings.Left((strt.Substring(strt.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1).ToLower), 2) <> "._") And _
-                      (strt <> "") And _
-                      ((strt.Substring(strt.LastIndexOf(".") + 1)).ToLower <> "db") And _
-                      ((strt.Substring(strt.LastIndexOf(".") + 1)).ToLower <> "lnk") And _
-                      ((strt.Substring(strt.LastIndexOf(".") + 1)).ToLower <> "ini") And _
-                      ((strt.Substring(strt.LastIndexOf(".") + 1)).ToLower <> "ds_store") And _
-                      ((strt.Substring(strt.LastIndexOf(".") + 1)).ToLower <> "trashes") And _
+        For Each foundFile In IO.Directory.GetFiles(strFolderName)
+            clash = (Strings.Left((foundFile.Substring(foundFile.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1).ToLower), 2) <> "._") And _
+                      (foundFile <> "") And _
+                      ((foundFile.Substring(foundFile.LastIndexOf(".") + 1)).ToLower <> "db") And _
+                      ((foundFile.Substring(foundFile.LastIndexOf(".") + 1)).ToLower <> "lnk") And _
+                      ((foundFile.Substring(foundFile.LastIndexOf(".") + 1)).ToLower <> "ini") And _
+                      ((foundFile.Substring(foundFile.LastIndexOf(".") + 1)).ToLower <> "ds_store") And _
+                      ((foundFile.Substring(foundFile.LastIndexOf(".") + 1)).ToLower <> "trashes") And _
                       sub_clash = False
             If clash = True Then
-                dir_count = True
+                has_content = True
                 Exit For
             End If
             sub_clash = False
         Next
         ' Any subfolder counts as content, even an empty one.
-        For Each strf In IO.Directory.GetDirectories(strFolderName)
-            dir_count = True
+        For Each foundDir In IO.Directory.GetDirectories(strFolderName)
+            has_content = True
         Next
-        intCount = 0
+        clash_count = 0
         ' A drive root already ends with its separator.
         dest_folder = strFolderName.TrimEnd(IO.Path.DirectorySeparatorChar) & IO.Path.DirectorySeparatorChar
         foldernamelist = New Collection
@@ -101,31 +101,31 @@ Partial Public Class frmMain
                 foldernamelist.Add(subfolder)
             Next
 
-            Dim in_list As Boolean
+            Dim add_folder As Boolean
 
             If foldernamelist.Count > 0 Then
                 ' Adds deeper levels that are not yet in the list, so the check covers subfolders
                 ' of subfolders too.
                 Do
-                    in_list = False
+                    add_folder = False
 
                     For a = 1 To foldernamelist.Count
                         For Each subfolder In IO.Directory.GetDirectories(foldernamelist(a))
                             For b = 1 To foldernamelist.Count
                                 If foldernamelist(b) = subfolder Then
-                                    in_list = False
+                                    add_folder = False
                                     Exit For
                                 Else
-                                    in_list = True
+                                    add_folder = True
                                 End If
                             Next
-                            If in_list = True Then
+                            If add_folder = True Then
                                 foldernamelist.Add(subfolder)
                             End If
                         Next
 
                     Next
-                Loop While in_list
+                Loop While add_folder
             End If
 
             For j = 0 To Me.ListView1.Items.Count - 1
@@ -145,7 +145,7 @@ Partial Public Class frmMain
                 Next
                 If clash = True Then
                     clashlist.Add((ti.FolderName))
-                    intCount += 1
+                    clash_count += 1
 
                 End If
             Next
@@ -159,14 +159,14 @@ Partial Public Class frmMain
 
                 If dest_folder = ti.FolderName Then ' compares the destination folder with the folder of the listed file.
                     clashlist.Add((ti.FolderName))
-                    intCount += 1
+                    clash_count += 1
                     frmMain.do_not_delete = True
                 End If
             Next
 
         End If
-        If intCount > 0 Then
-            MessageBox.Show("       Caution! " & intCount.ToString & " of the files in the list are from the Destination folder!" & vbCrLf & _
+        If clash_count > 0 Then
+            MessageBox.Show("       Caution! " & clash_count.ToString & " of the files in the list are from the Destination folder!" & vbCrLf & _
                                 "                                    Export will now be cancelled" & vbCrLf & vbCrLf & _
                                 "Change Destination folder in Menu > Destination > Options and try again.", _
                             "Source and destination warning!", _
@@ -181,7 +181,7 @@ Partial Public Class frmMain
         End If
         ' Clearing needs real content in the destination, one of the delete options and something
         ' in the list to export.
-        If dir_count = True And Me.ListView1.Items.Count > 0 Then
+        If has_content = True And Me.ListView1.Items.Count > 0 Then
             If (delete_subfolder = True Or delete_files = True) Then
                 clear_destination()
             End If

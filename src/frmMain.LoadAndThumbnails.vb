@@ -8,7 +8,7 @@ Partial Public Class frmMain
     Public Sub LoadFile(ByVal filename As String)
 
 
-        Dim s, picfolder As String
+        Dim s, picfile As String
         Dim cnt, devnum, I As Integer
 
         ' Reloading the temporary file only redraws thumbnails. It is kept out of the recent-file
@@ -105,22 +105,22 @@ Partial Public Class frmMain
             unsupported_file_count = 0
 
             Do While EOF(1) <> True
-                picfolder = LineInput(1)
+                picfile = LineInput(1)
 
                 ' A star marks a bookmark. Only the last character is dropped, so the star must end
                 ' the line: "C:\pics\a.jpg*" becomes "C:\pics\a.jpg". The bookmark is kept even if the
                 ' file turns out to be missing.
-                If picfolder.Contains("*") Then
-                    picfolder = Strings.Left(picfolder, picfolder.Length - 1)
-                    bookmarks.Add(picfolder)
+                If picfile.Contains("*") Then
+                    picfile = Strings.Left(picfile, picfile.Length - 1)
+                    bookmarks.Add(picfile)
                 End If
 
                 ' Missing files are only counted and never added. unsupported_file_count is not raised
                 ' in this loop.
-                If File.Exists(picfolder) Then
-                    ti = New TagItem(picfolder)
+                If File.Exists(picfile) Then
+                    ti = New TagItem(picfile)
 
-                    add_file(picfolder)
+                    add_file(picfile)
 
                 Else
                     missing_file_count += 1
@@ -212,15 +212,15 @@ Partial Public Class frmMain
     ''' both.
     ''' </summary>
     Private Sub add_images_from_dpf(ByVal filename As String)
-        Dim s, picfolder As String
+        Dim s, picfile As String
         Dim cnt, devnum As Integer
-        Dim file_found, new_success As Boolean
+        Dim file_found, had_list As Boolean
 
         file_found = False
-        new_success = False
+        had_list = False
 
         ' Records whether a list already existed, which decides between red and green below.
-        If ListView1.Items.Count > 0 Then new_success = True 'we already have a dpf file loaded
+        If ListView1.Items.Count > 0 Then had_list = True 'we already have a dpf file loaded
 
 
         FileOpen(1, filename, OpenMode.Input)
@@ -264,17 +264,17 @@ Partial Public Class frmMain
             unsupported_file_count = 0
 
             Do While EOF(1) <> True
-                picfolder = LineInput(1)
+                picfile = LineInput(1)
 
-                If picfolder.Contains("*") Then
-                    picfolder = Strings.Left(picfolder, picfolder.Length - 1)
-                    bookmarks.Add(picfolder)
+                If picfile.Contains("*") Then
+                    picfile = Strings.Left(picfile, picfile.Length - 1)
+                    bookmarks.Add(picfile)
                 End If
 
-                If File.Exists(picfolder) Then
-                    ti = New TagItem(picfolder)
+                If File.Exists(picfile) Then
+                    ti = New TagItem(picfile)
 
-                    add_file(picfolder)
+                    add_file(picfile)
 
                     file_found = True
 
@@ -316,7 +316,7 @@ Partial Public Class frmMain
         ' success is not reset in this method, so a true left by an earlier load also selects this
         ' branch.
         If success = True Then
-            If new_success = True Then
+            If had_list = True Then
                 Call background("red")
             Else
                 Call background("green")
