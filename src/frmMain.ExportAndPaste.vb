@@ -216,16 +216,16 @@ Partial Public Class frmMain
         Dim fname As String
         Dim ext As String
         Dim cnt As Integer
-        Dim i As Integer
-        Dim o As Object
+        Dim offset As Integer
+        Dim pasted_file As Object
         Dim item As ListViewItem
         Dim lvi As ListViewItem
-        Dim newcol As Collection
+        Dim pasted_files As Collection
 
-        Dim startcol As Collection
+        Dim following_items As Collection
 
         Dim result As MsgBoxResult
-        Dim t As TagItem
+        Dim selected_tag As TagItem
 
         Dim strStream As Stream
         Dim img As System.Drawing.Image
@@ -234,8 +234,8 @@ Partial Public Class frmMain
         ' loops below do nothing then.
         strFileDropList = Clipboard.GetFileDropList()
         cnt = 0
-        newcol = New Collection
-        startcol = New Collection
+        pasted_files = New Collection
+        following_items = New Collection
         If Clipboard.ContainsFileDropList() Then
             ' With nothing selected there is no insert position, so files are appended and .dpf
             ' packages are expanded.
@@ -268,9 +268,9 @@ Partial Public Class frmMain
                                   MessageBoxIcon.Question, _
                                   MessageBoxDefaultButton.Button1)
 
-                ' i is the offset from the selected index: 0 inserts above it, 1 below it.
-                If result = MsgBoxResult.Yes Then i = 0
-                If result = MsgBoxResult.No Then i = 1
+                ' offset is counted from the selected index: 0 inserts above it, 1 below it.
+                If result = MsgBoxResult.Yes Then offset = 0
+                If result = MsgBoxResult.No Then offset = 1
                 If result = MsgBoxResult.Cancel Then
 
                     Exit Sub
@@ -285,14 +285,14 @@ Partial Public Class frmMain
 
                     ' With several items selected, the insert point is set by the first one.
                     lvi = Me.ListView1.SelectedItems(0)
-                    t = CType(lvi.Tag, TagItem)
+                    selected_tag = CType(lvi.Tag, TagItem)
 
 
 
-                    Dim y As Integer  ' insert position
-                    ' Example: selected index 3 and Below give y = 4, so the new files take
-                    ' positions 4 onward.
-                    y = Me.ListView1.SelectedItems(0).Index + i
+                    Dim insert_index As Integer
+                    ' Example: selected index 3 and Below give insert_index = 4, so the new files
+                    ' take positions 4 onward.
+                    insert_index = Me.ListView1.SelectedItems(0).Index + offset
 
 
                     ' The first non-image name stops the scan, so later images are skipped and
@@ -310,37 +310,37 @@ Partial Public Class frmMain
                         End Select
 
 
-                        newcol.Add(fname)
+                        pasted_files.Add(fname)
 
                     Next
 
                     ' Items are gathered first and removed afterwards, because removing by index
                     ' inside this loop would shift the indexes still to visit.
-                    For n = y To Me.ListView1.Items.Count - 1
-                        startcol.Add(Me.ListView1.Items.Item(n))
+                    For n = insert_index To Me.ListView1.Items.Count - 1
+                        following_items.Add(Me.ListView1.Items.Item(n))
                     Next
 
-                    For Each item In startcol
+                    For Each item In following_items
                         Me.ListView1.Items.Remove(item)
 
                     Next
-                    For Each o In newcol
+                    For Each pasted_file In pasted_files
 
-                        add_file(o)
+                        add_file(pasted_file)
 
                     Next
 
 
                     ' The same item objects are re-added after the new files, which keeps their
                     ' tags and order.
-                    For Each item In startcol
+                    For Each item In following_items
                         Me.ListView1.Items.Add(item)
 
                     Next
 
                     ' The selected item's file may have been moved or deleted since it was listed.
-                    If File.Exists(t.FolderName & t.FileName) Then
-                        strStream = File.OpenRead(t.FolderName & t.FileName)
+                    If File.Exists(selected_tag.FolderName & selected_tag.FileName) Then
+                        strStream = File.OpenRead(selected_tag.FolderName & selected_tag.FileName)
                         img = Image.FromStream(strStream)
                         img.Dispose()
                         strStream.Close()
@@ -352,7 +352,7 @@ Partial Public Class frmMain
                     If unit_size > 0 Then
                         list_size = list_size - unit_size
                     Else
-                        list_size = list_size - t.FileSize
+                        list_size = list_size - selected_tag.FileSize
                     End If
                     update_size()
 
