@@ -485,24 +485,24 @@ done:
         ' File number 1 is opened for output, replacing any existing file. FileOpen fails if
         ' number 1 is already in use.
         FileOpen(1, save_filename, OpenMode.Output)
-        Dim str1 As String
+        Dim line As String
         Dim cnt, tcnt As Int32
-        Dim lst_cnt As String
+        Dim header As String
 
         cnt = ListView1.Items.Count - 1
 
         ' The header holds the last row index, not the row count. Three items give 2, followed by
         ' the device number and device name.
-        lst_cnt = cnt.ToString & "," & current_device.ToString & "," & current_devicename
+        header = cnt.ToString & "," & current_device.ToString & "," & current_devicename
 
-        PrintLine(1, lst_cnt)
+        PrintLine(1, header)
 
         For tcnt = 0 To cnt
             ti = ListView1.Items(tcnt).Tag
             ' Each item gets one line: its full path followed by whatever is_bookmark returns for
             ' it.
-            str1 = ti.FolderName + ti.FileName + is_bookmark(ti.FolderName + ti.FileName)
-            PrintLine(1, str1)
+            line = ti.FolderName + ti.FileName + is_bookmark(ti.FolderName + ti.FileName)
+            PrintLine(1, line)
         Next
 
         FileClose(1)
